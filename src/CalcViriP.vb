@@ -50,6 +50,7 @@ Public Class CalcViriP
     WriteOnly Property Povrsina() As Double
         Set(ByVal value As Double)
             pPovrsina = value
+            txtDanViri_izracunaj()
         End Set
     End Property
 

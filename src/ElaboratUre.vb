@@ -212,21 +212,6 @@ Public Class ElaboratUre
             analizaP.IndeksiPrenosaZaHlajenje = analiza.IndeksiPrenosaZaHlajenje
             analizaP.Pridobi()
 
-            ' The winter and summer analyses trade their monthly Qn values. The winter value is
-            ' saved in mx first, because PopraviQn overwrites it before the summer analysis
-            ' receives it. Example: winter 900 and summer 40 in month j become winter 40 and
-            ' summer 900.
-            For j As Integer = 0 To 11
-                Dim mx As Double = analiza(j)
-                analiza.PopraviQn(j, analizaP(j))
-                analizaP.PopraviQn(j, mx)
-            Next
-
-            ' The totals are summed only after all twelve months are swapped, so each annual Qn
-            ' matches the exchanged monthly values.
-            analiza.sestejQn()
-            analizaP.sestejQn()
-
             pListAnalizaCona.Add(analiza)
             pListAnalizaConaP.Add(analizaP)
         Next
@@ -266,7 +251,7 @@ Public Class ElaboratUre
         Dim iKonstrukcije As Konstrukcije
 
         For Each iCona In pListCone
-            iKonstrukcije = New Konstrukcije(pProjekt, iCona, cKonstrukcija.eVrstaKonstrukcije.Zunanje)
+            iKonstrukcije = New Konstrukcije(pProjekt, iCona, cKonstrukcija.eVrstaKonstrukcije.Notranje)
             iKonstrukcije.Pridobi()
 
             For j As Integer = 0 To iKonstrukcije.Rows.Count - 1
@@ -423,7 +408,7 @@ Public Class ElaboratUre
         tOgrElektrika.Rows.Add(r)
 
         r = tOgrElektrika.NewRow
-        r(0) = "Electricity use for ventilation (Wc,aux)"
+        r(0) = "Electricity use for ventilation (Wv,aux)"
         r(1) = "kWh"
         tOgrElektrika.Rows.Add(r)
 

@@ -577,6 +577,7 @@ Public Class KonstrukcijaTla
         End Select
 
         'izracun U koncan
+        If Double.IsNaN(U) OrElse Double.IsInfinity(U) Then U = 0
         pKonstrukcija.Item("Ucalc") = U
 
         'naredimo status
@@ -664,7 +665,7 @@ Public Class KonstrukcijaTla
 
         ' Pending layer changes in pTempSloji are not part of the export.
         For row As Integer = 0 To Sloji.Rows.Count - 1
-            Dim slojTla As New Sloj(pId, slojTip.Rows(row).Item(0), 0)
+            Dim slojTla As New Sloj(pId, slojTip.Rows(row).Item(0), 1)
             slojTla.NewExport(eds)
         Next
     End Sub
@@ -686,8 +687,8 @@ Public Class KonstrukcijaTla
         VstaviKonstrukcijo()
 
         'preberemo rezervirani id, ki smo ga dali sloju
-        PridobiKonstrukcijo()
         pId = skupni.PridobiIdent()
+        PridobiKonstrukcijo()
         ' Selects the exported layers of the old id with idMode 1; each becomes a new Sloj under
         ' the new pId.
         Dim filter As String = "idKonstrukcija =" + CStr(id) + "and idMode = " + CStr(1)

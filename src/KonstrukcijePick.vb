@@ -87,7 +87,7 @@ Public Class KonstrukcijePick
         pTipKonstrukcijeCmd = konstrukcijeCmd.Parameters.Add("idVrstaKonstrukcije", OleDb.OleDbType.Integer)
         pTipKonstrukcijeCmd.Value = pVrstaKonstrukcije ' vrsta konstrukcije
         pProjektCmd = konstrukcijeCmd.Parameters.Add("idProjekt", OleDb.OleDbType.Integer)
-        pProjektCmd.Value = sTermo
+        pProjektCmd.Value = skupni.idProjektTERMO
         Rows.Clear()
         Try
             konstrukcije = konstrukcijeCmd.ExecuteReader()

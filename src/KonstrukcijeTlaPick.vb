@@ -71,7 +71,7 @@ Public Class KonstrukcijeTlaPick
         prmProjekt = cmd.Parameters.Add("idProjekt", OleDbType.Integer)
         ' OleDb parameters bind by position, so they are added in the order of the ? marks: kind
         ' first, then project.
-        prmProjekt.Value = sTermo
+        prmProjekt.Value = skupni.idProjektTERMO
 
         Dim dr As DataRow
         Dim i As Short
@@ -122,10 +122,10 @@ Public Class KonstrukcijeTlaPick
         'Zamenjan klavzularni select v navadnega da se lahko norme analize prekopirajo in ne nastavljajo na neumnih privzetih vrednostih
         sqlCmd = "INSERT INTO KonstrukcijaTla ( Naziv, Povrsina, idTipKonstrukcije, Obseg, DebelinaZidu, " & _
         "PrevodnostTal, GlobinaIzolacije, DebelinaIzolacije, PrevodnostIzolacije, GlobinaKleti, TempMedij, " & _
-        "idCona, idProjekt, Status, Ucalc, AnalizaOK, b ) " & _
+        "idCona, idProjekt, Status, Ucalc, AnalizaOK, b, VnosU, VnosUSloji ) " & _
         "SELECT ?, a.Povrsina, a.idTipKonstrukcije, a.Obseg, a.DebelinaZidu, " & _
         "a.PrevodnostTal, a.GlobinaIzolacije, a.DebelinaIzolacije, a.PrevodnostIzolacije, a.GlobinaKleti, a.TempMedij, " & _
-        "? , ?, a.Status, a.Ucalc, a.AnalizaOK, a.b FROM KonstrukcijaTla a Where idKonstrukcijaTla  = ?"
+        "? , ?, a.Status, a.Ucalc, a.AnalizaOK, a.b, a.VnosU, a.VnosUSloji FROM KonstrukcijaTla a Where idKonstrukcijaTla  = ?"
 
         ' Every field is copied from the source row except the name, zone and project, which come
         ' from the new name and the current selection. The copy can therefore land in a different

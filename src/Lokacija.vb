@@ -133,10 +133,13 @@ Public Class Lokacija
                 Me.pPodatki(dt.Columns(j).Caption) = kordRow(dt.Columns(j).Caption)
             Next
             dt.AcceptChanges()
-            ' Imported rows use the table names Zacetek and Konec. They are copied to the keys
-            ' that Vstavi and Azuriraj read.
+            ' Imported rows use the table names (Zacetek, Konec, Povprecna, ProjTemp,
+            ' TempPrimankljaj). They are copied to the keys that Vstavi and Azuriraj read.
             pPodatki("OgrevanjeZacetek") = pPodatki("Zacetek")
             pPodatki("OgrevanjeKonec") = pPodatki("Konec")
+            pPodatki("TPovprecna") = pPodatki("Povprecna")
+            pPodatki("TProjektna") = pPodatki("ProjTemp")
+            pPodatki("TPrimankljaj") = pPodatki("TempPrimankljaj")
             dt = Nothing
 
             obj = New Lokacije()
@@ -445,7 +448,7 @@ Public Class Lokacija
 
         parT = cmd.Parameters.Add("Povprecna", OleDbType.Double)
         parT.Value = Me.pPodatki("TPovprecna")
-        parTProj = cmd.Parameters.Add("ProjTemp", OleDbType.Integer)
+        parTProj = cmd.Parameters.Add("ProjTemp", OleDbType.Double)
         parTProj.Value = Me.pPodatki("TProjektna")
         parTPrim = cmd.Parameters.Add("TempPrimankljaj", OleDbType.Integer)
         parTPrim.Value = Me.pPodatki("TPrimankljaj")
@@ -627,6 +630,7 @@ Public Class Lokacija
                 vsaenergija += (r(im) * stDniMesec(im - 2))
             Next
             r(14) = CInt(vsaenergija / 1000)
+            pPodatki("EnergijaSevanja") = r(14)
             tSevanje.Rows.Add(r)
 
             For irw As Integer = 1 To 48  'konicne vrstice 1-48

@@ -442,7 +442,7 @@ Public Class Material
         par5.Value = pPodatki("dopkon")
 
         par12 = cmd.Parameters.Add("unid", OleDb.OleDbType.Guid)
-        par12.Value = Guid.NewGuid
+        par12.Value = If(pPodatki("unid") Is Nothing OrElse IsDBNull(pPodatki("unid")) OrElse Guid.Empty.Equals(pPodatki("unid")), Guid.NewGuid, pPodatki("unid"))
 
 
         Try

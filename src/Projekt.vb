@@ -253,7 +253,6 @@ Public Class Projekt
         pProjekt("LokacijaX") = 0
         pProjekt("LokacijaY") = 0
         pProjekt("Pravilnik") = PravilnikEnum.Pravilnik2010
-        ' This unid never reaches the database; VstaviProjekt always writes a new Guid.
         pProjekt("unid") = Guid.NewGuid
         pProjekt("pravilnik2014") = False
 
@@ -356,7 +355,7 @@ Public Class Projekt
         Catch ex As Exception
             Throw New Exception("Get project" & vbLf & ex.Message)
         Finally
-            reader.Close()
+            If reader IsNot Nothing Then reader.Close()
         End Try
 
     End Sub
@@ -425,13 +424,13 @@ Public Class Projekt
                 ' No location row: the monthly temperatures and humidities are left as they were.
                 pProjekt("TProjektna") = ""
                 pProjekt("TPrimankljaj") = ""
-                pProjekt("EnergijaSevanje") = ""
+                pProjekt("EnergijaSevanja") = ""
             End If
 
         Catch ex As Exception
             Throw New Exception("Get location data" & vbLf & ex.Message)
         Finally
-            reader.Close()
+            If reader IsNot Nothing Then reader.Close()
         End Try
 
     End Sub
@@ -551,7 +550,7 @@ Public Class Projekt
 
         ' Column 0 of each listed row is the id passed to the Cona constructor.
         For i As Short = 0 To cone.Rows.Count - 1
-            conaBrisi = New Cona(Me, cone.Rows(i)(0))
+            conaBrisi = New Cona(Me, CInt(cone.Rows(i)(0)))
             conaBrisi.Brisi()
         Next
 
@@ -582,7 +581,7 @@ Public Class Projekt
         pr.Pridobi()
 
         For i As Short = 0 To pr.Rows.Count - 1
-            pp = New SistemPrezrac(Me, pr.Rows(i)(0))
+            pp = New SistemPrezrac(Me, CInt(pr.Rows(i)(0)))
             pp.Brisi()
         Next
 
@@ -591,7 +590,7 @@ Public Class Projekt
         ogr.Pridobi()
 
         For i As Short = 0 To ogr.Rows.Count - 1
-            ogrPrez = New SistemOgrevanja(Me, ogr.Rows(i)(0))
+            ogrPrez = New SistemOgrevanja(Me, CInt(ogr.Rows(i)(0)))
             ogrPrez.Brisi()
         Next
 
@@ -609,7 +608,7 @@ Public Class Projekt
         ove.Pridobi()
 
         For i As Short = 0 To ove.Rows.Count - 1
-            OVEprez = New SistemOve(Me, ove.Rows(i)(0))
+            OVEprez = New SistemOve(Me, CInt(ove.Rows(i)(0)))
             OVEprez.Brisi()
         Next
 
@@ -618,7 +617,7 @@ Public Class Projekt
         ohlajevanje.Pridobi()
 
         For i As Short = 0 To ohlajevanje.Rows.Count - 1
-            hlajenjePrez = New SistemHlajenja(Me, ohlajevanje.Rows(i)(0))
+            hlajenjePrez = New SistemHlajenja(Me, CInt(ohlajevanje.Rows(i)(0)))
             hlajenjePrez.Brisi()
         Next
 
@@ -627,7 +626,7 @@ Public Class Projekt
         tzv.Pridobi()
 
         For i As Short = 0 To tzv.Rows.Count - 1
-            TVprez = New SistemTV(Me, tzv.Rows(i)(0))
+            TVprez = New SistemTV(Me, CInt(tzv.Rows(i)(0)))
             TVprez.Brisi()
         Next
 
@@ -690,10 +689,9 @@ Public Class Projekt
         parPravilnik = cmd.Parameters.Add("Pravilnik", OleDbType.UnsignedTinyInt)
         parPravilnik.Value = pProjekt("Pravilnik")
 
-        ' Always a new Guid, so a project inserted by NewImport does not keep the unid of the
-        ' imported row.
+        ' The project's own unid (new from InitValues, or the imported one), so an import can find it.
         parUnid = cmd.Parameters.Add("unid", OleDbType.Guid)
-        parUnid.Value = Guid.NewGuid
+        parUnid.Value = pProjekt("unid")
 
         parPravilnik2014 = cmd.Parameters.Add("pravilnik2014", OleDbType.Boolean)
         parPravilnik2014.Value = pProjekt("pravilnik2014")
@@ -882,7 +880,7 @@ Public Class Projekt
             Dim idStara As String
 
             For i As Short = 0 To conaAliKosi.Rows.Count - 1
-                rowCona = New Cona(Me, conaAliKosi.Rows(i)(0))
+                rowCona = New Cona(Me, CInt(conaAliKosi.Rows(i)(0)))
                 rowCona.Pridobi()
                 idStara = rowCona("idPovezanaCona").ToString()
                 rowCona("idPovezanaCona") = skupni.coneIdMirror(idStara)
@@ -980,7 +978,7 @@ Public Class Projekt
         Dim izvozCona As Cona
 
         For i = 0 To cone.Rows.Count - 1
-            izvozCona = New Cona(Me, cone.Rows(i)(0))
+            izvozCona = New Cona(Me, CInt(cone.Rows(i)(0)))
             izvozCona.NewExport(eds)
         Next
 
@@ -990,7 +988,7 @@ Public Class Projekt
         sPrezracevanje.Pridobi()
 
         For i = 0 To sPrezracevanje.Rows.Count - 1
-            Dim sistem = New SistemPrezrac(Me, sPrezracevanje.Rows(i)(0))
+            Dim sistem = New SistemPrezrac(Me, CInt(sPrezracevanje.Rows(i)(0)))
             sistem.NewExport(eds)
         Next
 
@@ -1006,7 +1004,7 @@ Public Class Projekt
         sOgrevanje.Pridobi()
 
         For i = 0 To sOgrevanje.Rows.Count - 1
-            Dim sistem = New SistemOgrevanja(Me, sOgrevanje.Rows(i)(0))
+            Dim sistem = New SistemOgrevanja(Me, CInt(sOgrevanje.Rows(i)(0)))
             sistem.NewExport(eds)
         Next
 
@@ -1015,7 +1013,7 @@ Public Class Projekt
         sTV.Pridobi()
 
         For i = 0 To sTV.Rows.Count - 1
-            Dim sistem = New SistemTV(Me, sTV.Rows(i)(0))
+            Dim sistem = New SistemTV(Me, CInt(sTV.Rows(i)(0)))
             sistem.NewExport(eds)
         Next
 
@@ -1023,7 +1021,7 @@ Public Class Projekt
         sHlajenje.Pridobi()
 
         For i = 0 To sHlajenje.Rows.Count - 1
-            Dim sistem = New SistemHlajenja(Me, sHlajenje.Rows(i)(0))
+            Dim sistem = New SistemHlajenja(Me, CInt(sHlajenje.Rows(i)(0)))
             sistem.NewExport(eds)
         Next
 
@@ -1031,7 +1029,7 @@ Public Class Projekt
         sOVE.Pridobi()
 
         For i = 0 To sOVE.Rows.Count - 1
-            Dim sistem = New SistemOve(Me, sOVE.Rows(i)(0))
+            Dim sistem = New SistemOve(Me, CInt(sOVE.Rows(i)(0)))
             sistem.NewExport(eds)
         Next
 
@@ -1062,7 +1060,7 @@ Public Class Projekt
         Catch ex As Exception
             Throw New Exception("Get project for export" & vbLf & ex.Message)
         Finally
-            reader.Close()
+            If reader IsNot Nothing Then reader.Close()
         End Try
 
     End Function
@@ -1085,7 +1083,7 @@ Public Class Projekt
 
         For i As Short = 0 To cone.Rows.Count - 1
 
-            izbranaCona = New Cona(Me, cone.Rows(i)(0))
+            izbranaCona = New Cona(Me, CInt(cone.Rows(i)(0)))
 
             'konstrukcije
             kks = New Konstrukcije(Me, izbranaCona)
@@ -1093,7 +1091,7 @@ Public Class Projekt
 
             For j As Short = 0 To kks.Rows.Count - 1
 
-                kk = New Konstrukcija(Me, izbranaCona, kks.Rows(j)(0))
+                kk = New Konstrukcija(Me, izbranaCona, CInt(kks.Rows(j)(0)))
                 kk.AzurirajPoPravilniku()
 
             Next
@@ -1104,7 +1102,7 @@ Public Class Projekt
 
             For j As Short = 0 To kos.Rows.Count - 1
 
-                kosTla = New KonstrukcijaTla(Me, izbranaCona, kos.Rows(j)(0))
+                kosTla = New KonstrukcijaTla(Me, izbranaCona, CInt(kos.Rows(j)(0)))
                 kosTla.AzurirajPoPravilniku()
 
             Next
@@ -1115,7 +1113,7 @@ Public Class Projekt
 
             For j As Short = 0 To oks.Rows.Count - 1
 
-                ok = New Okno(Me, izbranaCona, oks.Rows(j)(0))
+                ok = New Okno(Me, izbranaCona, CInt(oks.Rows(j)(0)))
                 ok.AzurirajPoPravilniku()
 
             Next

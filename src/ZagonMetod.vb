@@ -33,7 +33,7 @@ Public Class ZagonMetod
         Catch ex As Exception
             Throw New Exception("<Pridobi ZagonMetode>" & vbLf & ex.Message)
         Finally
-            rdr.Close()
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
@@ -48,6 +48,11 @@ Public Class ZagonMetod
                     MsgBox("Test!")
                 Case "test2"
                     MsgBox("Test 2!")
+                Case "transform"
+                    ' Compass labels in the stored radiation tables to English; not repeatable.
+                    Dim t As New transform()
+                    t.PopraviVseFaktorje()
+                    t.PopraviVseKoordinate()
                 Case Else
                     Exit Sub
             End Select

@@ -18,7 +18,7 @@ Public Class cAnalizaKonstrukcije
 
 # Region "Customer events"
     Private Sub cAnalizaKonstrukcije_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        set_NaslovnaVrstica(Me, eNaslovTip.Cona)   'Meja, Stena, Okno, ...
+        NaslovnaVrstica(Me) = eNaslovTip.Cona
 
         ' napolnimo vsebino tabel
         Me.gridAnaliza.DataSource = Me.pKonstrukcija.SlojiAnaliza
@@ -119,7 +119,7 @@ Public Class cAnalizaKonstrukcije
 
 #Region "Populate the control values"
     Private Sub NapolniVrednostiAnalize()
-        set_NaslovnaVrstica(Me, eNaslovTip.Projekt)
+        NaslovnaVrstica(Me) = eNaslovTip.Projekt
 
         ' Pavšalne vrednosti
         txtU.LabelText = Format(Me.pKonstrukcija("Ucalc"), "#0.000")

@@ -2,7 +2,7 @@ Partial Public Class cCona
     Inherits System.Windows.Forms.UserControl
 
 #Region "potrdi, preklici, brisi, nov gumbi"
-    Private Sub btnPotrdi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnPotrdi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPotrdi.Click
         If PreveriPodatke() = False Then
             Exit Sub
         End If
@@ -79,7 +79,7 @@ Partial Public Class cCona
         End Try
     End Sub
 
-    Private Sub btnPreklici_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnPreklici_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPreklici.Click
         OmogociVnosnaPolja(False)
         'pojdi na prejšnji položaj
         If pNacin = 1 Then
@@ -110,7 +110,7 @@ Partial Public Class cCona
 
 #End Region
 
-    Private Sub rbOgrevanaDa_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub rbOgrevanaDa_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbOgrevanaDa.CheckedChanged
         ' Heated with interruptions: both temperatures become read-only and come from the
         ' calculator, which opens right away when a box is empty.
         If rbOgrevanaDa.Checked = True And pEditMode = True Then
@@ -133,7 +133,7 @@ Partial Public Class cCona
         End If
     End Sub
 
-    Private Sub rbOgrevanaNe_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub rbOgrevanaNe_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbOgrevanaNe.CheckedChanged
         If rbOgrevanaNe.Checked = True Then
             calcTemp.Visible = False
             calcTempP.Visible = False
@@ -152,7 +152,7 @@ Partial Public Class cCona
         End If
     End Sub
 
-    Private Sub calcTemp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub calcTemp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles calcTemp.Click
         Dim c As New CalcPomoc()
         c.Location = IzracunjaPozicijoZaCalc(calcTemp, c.Width)
         c.Type = CalcPomoc.CalcType.Temperatura
@@ -175,7 +175,7 @@ Partial Public Class cCona
     End Sub
 
 #Region "pick gumbi"
-    Private Sub pickNamembnost_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub pickNamembnost_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pickNamembnost.Click
         Dim frm As New pickNamembnost(NamembnostCone.ePrikaz.PrikazVConi)
         frm.parControl = Me
         frm.IdNamembnostIn = j("idNamembnost")
@@ -184,7 +184,7 @@ Partial Public Class cCona
         frm.Show()
     End Sub
 
-    Private Sub pickcNacin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub pickcNacin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pickcNacin.Click
         Dim frm As New pickNacinGradnje
         frm.parControl = Me
         frm.IdNacinGradnjeIn = j("idNacinGradnje")
@@ -195,7 +195,7 @@ Partial Public Class cCona
 
 #End Region
 
-    Private Sub btnNov_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnNov_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNov.Click
         If Me.selectedData = False Then
             Me.selectedData = True
             SkrijPrikaziVsebino()
@@ -222,13 +222,13 @@ Partial Public Class cCona
         txtNaziv.TextBox1.SelectAll()
     End Sub
 
-    Private Sub calcViri_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub calcViri_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles calcViri.Click
         Dim c As New CalcPomoc()
         c.Location = IzracunjaPozicijoZaCalc(calcViri, c.Width)
         c.SifraNamembnosti = j("SifraN")
         c.Type = CalcPomoc.CalcType.Viri
         If (txtNotranjiViri.MyText <> "") Then
-            c.SetZacetneVrednosti(j("UrDanViri"), CDbl(j("DanViri")), CDbl(j("NotranjiViri")))
+            c.SetZacetneVrednosti(j("UrDanViri"), CDbl(j("DanViri")), CDbl(txtNotranjiViri.MyText))
         Else
             c.SetZacetneVrednosti(j("UrDanViri"), CDbl(j("DanViri")), CDbl(j("NotranjiViri")))
         End If
@@ -243,7 +243,7 @@ Partial Public Class cCona
         End If
     End Sub
 
-    Private Sub pickCona_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub pickCona_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pickCona.Click
         Dim frm As New pickCone
         ' Only heated zones are offered, and the zone's own id is excluded so it cannot be linked
         ' to itself.
@@ -256,7 +256,7 @@ Partial Public Class cCona
         frm.Show()
     End Sub
 
-    Private Sub txtNamembnost_ValueChanged(ByVal sender As cTextBox)
+    Private Sub txtNamembnost_ValueChanged(ByVal sender As cTextBox) Handles txtNamembnost.ValueChanged
         If j Is Nothing = False Then
             ' An empty code means no usage is chosen yet, so both field groups are hidden; in edit
             ' mode both are reset.
@@ -337,12 +337,14 @@ Partial Public Class cCona
         txtNetoPovrsina.Visible = prikazi
         lblEnota3.Visible = prikazi
 
-        lblRefPovrsina.Visible = IIf(prikazi = True And j("SifraN") <> "111" And j("SifraN") <> "112", True, False)
-        txtRefPovrsina.Visible = IIf(prikazi = True And j("SifraN") <> "111" And j("SifraN") <> "112", True, False)
-        lblEnota7.Visible = IIf(prikazi = True And j("SifraN") <> "111" And j("SifraN") <> "112", True, False)
+        ' AndAlso: j is Nothing when nothing is shown.
+        Dim ref As Boolean = prikazi AndAlso j("SifraN") <> "111" AndAlso j("SifraN") <> "112"
+        lblRefPovrsina.Visible = ref
+        txtRefPovrsina.Visible = ref
+        lblEnota7.Visible = ref
 
-        lblStStanovanj.Visible = IIf(prikazi = True And j("SifraN") = "112", True, False)
-        txtStStanovanj.Visible = IIf(prikazi = True And j("SifraN") = "112", True, False)
+        lblStStanovanj.Visible = prikazi AndAlso j("SifraN") = "112"
+        txtStStanovanj.Visible = prikazi AndAlso j("SifraN") = "112"
         ' With code 112 shown, the reset value of 1 apartment is raised to 2.
         If txtStStanovanj.Visible = True And txtStStanovanj.MyText = "1" Then
             txtStStanovanj.MyText = "2"
@@ -445,7 +447,7 @@ Partial Public Class cCona
     End Sub
 
 
-    Private Sub pickTesnost_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub pickTesnost_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pickTesnost.Click
         Dim frm As New pickTesnost
         frm.parControl = Me
         frm.TesnostIn = j("Tesnost")
@@ -454,8 +456,8 @@ Partial Public Class cCona
         frm.Show()
     End Sub
 
-    Private Sub btnBrisi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        If MsgBox("Zone will be deleted. Continue?", MsgBoxStyle.YesNo, "Zone deletition") = Microsoft.VisualBasic.MsgBoxResult.Yes Then
+    Private Sub btnBrisi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrisi.Click
+        If MsgBox("Zone will be deleted. Continue?", MsgBoxStyle.YesNo, "Zone deletion") = Microsoft.VisualBasic.MsgBoxResult.Yes Then
             Try
                 ' The stored record is deleted first. On failure it returns before the grid row is
                 ' removed, so the list keeps matching storage.
@@ -475,7 +477,7 @@ Partial Public Class cCona
         End If
     End Sub
 
-    Private Sub pickPrezracevanje_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub pickPrezracevanje_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pickPrezracevanje.Click
         Dim frm As New pickNacinPrezracevanja
         frm.parControl = Me
         frm.idPrezracevanjeIn = j("idPrezracevanje")
@@ -484,7 +486,7 @@ Partial Public Class cCona
         frm.Show()
     End Sub
 
-    Private Sub pickLega_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub pickLega_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pickLega.Click
         Dim frm As New pickLegaStavbe
         frm.parControl = Me
         frm.OznakaIn = j("LegaStavbe")
@@ -493,7 +495,7 @@ Partial Public Class cCona
         frm.Show()
     End Sub
 
-    Private Sub pickZavetrovanost_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub pickZavetrovanost_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pickZavetrovanost.Click
         Dim frm As New pickZavetrovanost
         frm.parControl = Me
         frm.OznakaIn = j("Zavetrovanost")
@@ -502,7 +504,7 @@ Partial Public Class cCona
         frm.Show()
     End Sub
 
-    Private Sub txtPrezracevanje_ValueChanged(ByVal sender As cTextBox)
+    Private Sub txtPrezracevanje_ValueChanged(ByVal sender As cTextBox) Handles txtPrezracevanje.ValueChanged
         If j Is Nothing = False Then
             ' Ventilation fields apply only to heated zones; unheated and unset types hide all
             ' three groups.

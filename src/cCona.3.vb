@@ -50,7 +50,7 @@ Partial Public Class cCona
         txtIzkoristekVracanja.MyText = CDbl(j("IzkVracTop"))
     End Sub
 
-    Private Sub pickIzmenjava_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub pickIzmenjava_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pickIzmenjava.Click
         Dim frm As CalcPrezrac = New CalcPrezrac
         frm.Location = IzracunjaPozicijoZaCalc(pickIzmenjava, frm.Width)
         ' The second start value matches what CalculateValue returns for each type: the rate for
@@ -175,7 +175,7 @@ Partial Public Class cCona
         Return True
     End Function
 
-    Private Sub calcTempP_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub calcTempP_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles calcTempP.Click
         Dim frm As CalcPomoc = New CalcPomoc
         frm.Location = IzracunjaPozicijoZaCalc(calcTempP, frm.Width)
 
@@ -196,7 +196,7 @@ Partial Public Class cCona
         End If
     End Sub
 
-    Private Sub pickIzmenjavaP_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub pickIzmenjavaP_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pickIzmenjavaP.Click
         Dim frm As CalcPrezrac = New CalcPrezrac
         frm.Location = IzracunjaPozicijoZaCalc(pickIzmenjavaP, frm.Width)
 
@@ -225,7 +225,7 @@ Partial Public Class cCona
         End If
     End Sub
 
-    Private Sub calcViriP_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub calcViriP_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles calcViriP.Click
         ' The gains dialog needs the net floor area, so it does not open without one.
         If Trim(txtNetoPovrsina.MyText) = "" Then
             MsgBox(txtNetoPovrsina.ErrorMessage, MsgBoxStyle.Critical, "Error")
@@ -235,7 +235,7 @@ Partial Public Class cCona
         frm.Location = IzracunjaPozicijoZaCalc(calcViriP, frm.Width)
 
         If txtNotranjiViriP.MyText <> "" Then
-            frm.SetZacetneVrednosti(j("UrDanViriP"), j("NotranjiViriP"), j("MocRazsvetljava"), j("MocNaprave"), j("MocStLjudi"), j("NetoPovrsina"))
+            frm.SetZacetneVrednosti(j("UrDanViriP"), CDbl(txtNotranjiViriP.MyText), j("MocRazsvetljava"), j("MocNaprave"), j("MocStLjudi"), j("NetoPovrsina"))
         Else
             frm.SetZacetneVrednosti(j("UrDanViriP"), j("NotranjiViriP"), j("MocRazsvetljava"), j("MocNaprave"), j("MocStLjudi"), j("NetoPovrsina"))
         End If
@@ -254,21 +254,23 @@ Partial Public Class cCona
         End If
     End Sub
 
-    Private Sub txtNetoPovrsina_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
-        ' Recalculates the gains from the stored powers and the new area without showing the
-        ' dialog. Only the text box is updated, not NotranjiViriP.
+    Private Sub txtNetoPovrsina_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtNetoPovrsina.Leave
+        ' Recalculates the summer gains from the stored powers and the new area without showing
+        ' the dialog: the night gains are solved with the old area, the day gains follow the new one.
         If Trim(txtNetoPovrsina.MyText) <> "" Then
 
             Dim frm As CalcViriP = New CalcViriP
 
+            frm.SetZacetneVrednosti(j("UrDanViriP"), j("NotranjiViriP"), j("MocRazsvetljava"), j("MocNaprave"), j("MocStLjudi"), IIf(j("NetoPovrsina") > 0, j("NetoPovrsina"), CDbl(txtNetoPovrsina.MyText)))
             j("NetoPovrsina") = CDbl(txtNetoPovrsina.MyText)
-            frm.SetZacetneVrednosti(j("UrDanViriP"), j("NotranjiViriP"), j("MocRazsvetljava"), j("MocNaprave"), j("MocStLjudi"), j("NetoPovrsina"))
+            frm.Povrsina = j("NetoPovrsina")
+            j("NotranjiViriP") = frm.ReCalculateValue
 
-            txtNotranjiViriP.MyText = Format(CDbl(frm.ReCalculateValue), "#0.##")
+            txtNotranjiViriP.MyText = Format(CDbl(j("NotranjiViriP")), "#0.##")
         End If
     End Sub
 
-    Private Sub txtNetoProstor_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtNetoProstor_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtNetoProstor.Leave
         ' Runs only in edit mode. An empty box keeps the previous NetoVolumen.
         If Not pEditMode Then Exit Sub
         If txtNetoProstor.MyText <> "" Then j("NetoVolumen") = CDbl(txtNetoProstor.MyText)
@@ -293,30 +295,30 @@ Partial Public Class cCona
 #Region " PREDGREVANJE "
 
 
-    Private Sub txtVlaznost_ValueChanged(ByVal sender As cTextBox)
+    Private Sub txtVlaznost_ValueChanged(ByVal sender As cTextBox) Handles txtVlaznost.ValueChanged
         ' Humidity is capped at 100.
         If txtVlaznost.MyText <> "" AndAlso CInt(txtVlaznost.MyText) > 100 Then txtVlaznost.MyText = "100"
     End Sub
 
-    Private Sub txtNotranjaTemp_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtNotranjaTemp_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtNotranjaTemp.Leave
         If txtNotranjaTemp.MyText <> "" Then
             ' Rewrites the entry with at most one decimal, so stored text and display agree.
             txtNotranjaTemp.MyText = Format(CDbl(txtNotranjaTemp.MyText), "#0.#")
         End If
     End Sub
 
-    Private Sub txtNotranjaTempP_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtNotranjaTempP_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtNotranjaTempP.Leave
         If txtNotranjaTempP.MyText <> "" Then
             txtNotranjaTempP.MyText = Format(CDbl(txtNotranjaTempP.MyText), "#0.#")
         End If
     End Sub
 
-    Private Sub rbpd_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub rbpd_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbpd.CheckedChanged
         ' The preheating button appears only in edit mode with rbpd selected.
         pickPred.Visible = pEditMode AndAlso rbpd.Checked
     End Sub
 
-    Private Sub pickPred_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub pickPred_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pickPred.Click
         Dim frm As frmPredgrevanje = New frmPredgrevanje
 
         frm.pcona = j
@@ -325,7 +327,8 @@ Partial Public Class cCona
 
 #End Region
 
-    Private Sub gridCone_AfterSort(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.SortColEventArgs)
+    Private Sub gridCone_AfterSort(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.SortColEventArgs) Handles gridCone.AfterSort
+        If j Is Nothing Then Exit Sub
         ' After sorting, the row whose first column holds j.Id is reselected so the selection
         ' follows it to its new position.
         Dim i As Integer = gridCone.FindRow(j.Id, 0, 0, False)
@@ -335,14 +338,14 @@ Partial Public Class cCona
 
 #Region " Toolbar event handlers "
 
-    Private Sub pickNeto_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub pickNeto_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles calcNeto.Click
         If txtBrutoProstor.MyText <> "" Then
             ' Estimates net volume as 80 % of gross, rounded to two decimals: 250 → 200.
             txtNetoProstor.MyText = Math.Round(CDbl(txtBrutoProstor.MyText) * 0.8, 2)
         End If
     End Sub
 
-    Private Sub gridCone_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub gridCone_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles gridCone.DoubleClick
         ' Opens the editor only for a row past the first one and only while the edit button is
         ' shown.
         If gridCone.RowSel > 0 AndAlso btnUredi.Visible Then btnUredi_Click(btnUredi, New EventArgs)

@@ -1,6 +1,16 @@
 Partial Class cCona
     Inherits System.Windows.Forms.UserControl
 
+    Friend WithEvents pnlHeader As System.Windows.Forms.Panel
+    Friend WithEvents pnlSeznam As Syncfusion.Windows.Forms.Tools.GradientPanel
+    Friend WithEvents lblHeader, lblNaziv, lblNamembnost, lblBrutoProstor, lblVisinaEtaze, lblVisinaEnota, lblNetoProstor,
+        lblNetoPovrsina, lblOgrevano, lblNotranjaTemp, lblNotranjaTempP, lblNotranjiViri, lblNotranjiViriP, lblNacinGradnje,
+        lblVlaznost, lblPovezanaCona, lblTesnost, lblPrezracevanje, lblSteviloIzmenjav, lblSteviloIzmenjavP, lblKolicinaZraka,
+        lblKolicinaZrakaP, lblImenjave50Pa, lblLega, lblZavetrovanost, lblIzkoristekVracanja, lblPred, lblStEtaz, lblStStanovanj,
+        lblSirina, lblDolzina, lblEnota1, lblEnota2, lblEnota3, lblEnota4, lblEnota5, lblEnota5P, lblEnota6, lblEnota7,
+        lblEnotaTempP, lblEnotaSirina, lblEnotaDolzina, lblEnotaIzmenjavaZ, lblEnotaIzmenjavaZP, lblKolicinaZrakaEnota,
+        lblKolicinaZrakaEnotaP, lblIzmenjavaZraka50Enota, lblIzkoristekVracanjaEnota As System.Windows.Forms.Label
+
     'Required by the Windows Form Designer
     'Do not modify the contents of this method with the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _

@@ -66,10 +66,15 @@ Partial Public Class cCona
     Private pNacin As Byte
     Private idPrikazanProjekt As Integer
     Private selectedData As Boolean
+    Private oldRowSel As Integer = -1
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
 
     Public Sub PrikaziCone()
 
-        selectedData = False
+        selectedData = izbranaCona IsNot Nothing
         ' skrij in prikaži vsebino
         SkrijPrikaziVsebino()
         ' posodobi naslov
@@ -127,7 +132,7 @@ Partial Public Class cCona
             NaslovnaVrstica(Me) = eNaslovTip.Cona
             ' Row 0 is the fixed header row, so RowSel must be above 0. The row is reselected only
             ' when it shows a different zone, which avoids a needless AfterSelChange.
-            If gridCone.RowSel > 0 AndAlso gridCone.Rows(gridCone.RowSel).Item("idCona") <> izbranaCona.Id Then
+            If gridCone.RowSel <= 0 OrElse gridCone.Rows(gridCone.RowSel).Item("idCona") <> izbranaCona.Id Then
                 Dim jj As Integer
                 jj = gridCone.FindRow(CStr(izbranaCona.Id), 0, 0, False, True, False)
                 ' FindRow returns -1 when the id is not found, and row 0 is the header, so only a
@@ -169,7 +174,7 @@ Partial Public Class cCona
             gridCone.Select(-1, 1, True)
         End If
     End Sub
-    Private Sub gridCone_AfterSelChange(sender As Object, e As C1.Win.C1FlexGrid.RangeEventArgs)
+    Private Sub gridCone_AfterSelChange(sender As Object, e As C1.Win.C1FlexGrid.RangeEventArgs) Handles gridCone.AfterSelChange
         If Not pgridEventEnabled Then Exit Sub
         If gridCone.RowSel > 0 Then
             If Not selectedData Then
@@ -488,7 +493,7 @@ Partial Public Class cCona
         pickPred.Visible = j.Item("PredOgrevanje") And omogoci
 
     End Sub
-    Private Sub btnUredi_Click(sender As Object, e As EventArgs)
+    Private Sub btnUredi_Click(sender As Object, e As EventArgs) Handles btnUredi.Click
         pNacin = 0 ' 0-uredi, 1-nov
         OmogociVnosnaPolja(True)
         txtNaziv.Focus()
@@ -520,7 +525,7 @@ Partial Public Class cCona
             ' Ventilation consistency is checked only after all required fields pass. A failure of
             ' either the all-year or the summer check gives the same message.
             If Not (KontrolaPrezracevanja()) OrElse Not (KontrolaPrezracevanjaPoleti()) Then
-                MsgBox("Plese choose Mechanical with heat recovery", MsgBoxStyle.Exclamation, "Opozorilo")
+                MsgBox("Please choose Mechanical with heat recovery", MsgBoxStyle.Exclamation, "Opozorilo")
                 POkonci = False
             End If
         End If

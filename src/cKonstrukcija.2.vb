@@ -3,8 +3,6 @@ Imports C1.Win.C1FlexGrid
 Partial Public Class cKonstrukcija
     Inherits System.Windows.Forms.UserControl
 
-    Dim origTopUValueType As Integer
-
     Public Property Cona() As String
         Get
             Return pCona
@@ -24,25 +22,25 @@ Partial Public Class cKonstrukcija
             pVrstaKonstrukcije = value
             ' A kind not listed here keeps the previous label text.
             Select Case pVrstaKonstrukcije
-                Case eVrstaKonstrukcije.Prazno
+                Case eVrstaKonstrukcije.Nedolocena
                     Me.lblKonstrukcija.LabelText = ""
-                Case eVrstaKonstrukcije.Internal_building_structure
+                Case eVrstaKonstrukcije.Notranje
                     Me.lblKonstrukcija.LabelText = "Internal building structure"
-                Case eVrstaKonstrukcije.Windows_and_doors
+                Case eVrstaKonstrukcije.OknaInVrata
                     Me.lblKonstrukcija.LabelText = "Windows and doors"
-                Case eVrstaKonstrukcije.Windows_and_doors_in_separation_wall
+                Case eVrstaKonstrukcije.OknaInVrataVpredelnemZidu
                     Me.lblKonstrukcija.LabelText = "Windows and doors in separation wall"
-                Case eVrstaKonstrukcije.Separation_wall
+                Case eVrstaKonstrukcije.PredeleniZid
                     Me.lblKonstrukcija.LabelText = "Separation wall"
-                Case eVrstaKonstrukcije.Roof
+                Case eVrstaKonstrukcije.Strehe
                     Me.lblKonstrukcija.LabelText = "Roof"
-                Case eVrstaKonstrukcije.Floor
+                Case eVrstaKonstrukcije.Tla
                     Me.lblKonstrukcija.LabelText = "Floor"
-                Case eVrstaKonstrukcije.Heat_bridge
+                Case eVrstaKonstrukcije.ToplotniMostovi
                     Me.lblKonstrukcija.LabelText = "Heat bridge"
-                Case eVrstaKonstrukcije.Facade
+                Case eVrstaKonstrukcije.Zunanje
                     Me.lblKonstrukcija.LabelText = "Facade"
-                Case eVrstaKonstrukcije.Outer_envelope_of_unheated_zone
+                Case eVrstaKonstrukcije.ZunanjiOvojNeogrevanegaProstora
                     Me.lblKonstrukcija.LabelText = "Outer envelope of unheated zone"
             End Select
         End Set
@@ -51,25 +49,25 @@ Partial Public Class cKonstrukcija
     Public ReadOnly Property ImeKonstrukcije() As String
         Get
             Select Case pVrstaKonstrukcije
-                Case eVrstaKonstrukcije.Prazno
+                Case eVrstaKonstrukcije.Nedolocena
                     Return "Construction"
-                Case eVrstaKonstrukcije.Internal_building_structure
+                Case eVrstaKonstrukcije.Notranje
                     Return "Internal wall"
-                Case eVrstaKonstrukcije.Windows_and_doors
+                Case eVrstaKonstrukcije.OknaInVrata
                     Return "Windows and doors"
-                Case eVrstaKonstrukcije.Windows_and_doors_in_separation_wall
+                Case eVrstaKonstrukcije.OknaInVrataVpredelnemZidu
                     Return "Windows and doors in separate wall"
-                Case eVrstaKonstrukcije.Separation_wall
+                Case eVrstaKonstrukcije.PredeleniZid
                     Return "Separate wall"
-                Case eVrstaKonstrukcije.Roof
+                Case eVrstaKonstrukcije.Strehe
                     Return "Roof"
-                Case eVrstaKonstrukcije.Floor
+                Case eVrstaKonstrukcije.Tla
                     Return "Floor"
-                Case eVrstaKonstrukcije.Heat_bridge
+                Case eVrstaKonstrukcije.ToplotniMostovi
                     Return "Thermal bridge"
-                Case eVrstaKonstrukcije.Facade
+                Case eVrstaKonstrukcije.Zunanje
                     Return "Facade"
-                Case eVrstaKonstrukcije.Outer_envelope_of_unheated_zone
+                Case eVrstaKonstrukcije.ZunanjiOvojNeogrevanegaProstora
                     Return "External envelope of unheated zone"
             End Select
             ' Used for any kind not listed above.

@@ -48,7 +48,7 @@ Partial Public Class cKonstrukcijaTla
     Private Sub PrikaziSliko()
         If IsDBNull(cKonstrukcija("PotSlika")) = False AndAlso cKonstrukcija("PotSlika") <> "" Then
             ' The image path is relative to the application folder.
-            pnlImage.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "\" + cKonstrukcija("PotSlika"))
+            pnlImage.BackgroundImage = Image.FromFile(IO.Path.Combine(My.Application.Info.DirectoryPath, CStr(cKonstrukcija("PotSlika")).Replace("\"c, IO.Path.DirectorySeparatorChar)))
             If pnlImage.Visible = False Then
                 pnlImage.BringToFront()
                 pnlImage.Visible = True
@@ -165,7 +165,7 @@ Partial Public Class cKonstrukcijaTla
                 Dim ids As Integer = cKonstrukcija.Sloji.Rows.Find(gridSloji.Rows(gridSloji.RowSel)(0))(0)
                 cSloj = cKonstrukcija.PridobiSloj(ids)
                 If cSloj Is Nothing Then
-                    cSloj = New Sloj(cKonstrukcija.Id, ids)
+                    cSloj = New Sloj(cKonstrukcija.Id, ids, 1)
                 End If
                 ' Edits go to cInputSloj, not to cSloj. The selected layer changes only when
                 ' btnPopraviSloj copies the input back.
@@ -273,7 +273,7 @@ Partial Public Class cKonstrukcijaTla
 
     Private Function PreveriPodatkeMeteriala() As Boolean
 
-        If cInputSloj("idMaterial") Is Nothing Then
+        If cInputSloj("idMaterial") Is Nothing OrElse cInputSloj("idMaterial") = -1 Then
             MsgBox("Define Material", MsgBoxStyle.Critical, "Error")
             txtMaterial.Focus()
             Return False

@@ -66,7 +66,7 @@ Public Class cProjekt
 
             ' Column 0 of the grid holds the project id; it is looked up by primary key in
             ' projekti, and column 0 of the found row becomes the Projekt id.
-            m = New Projekt(projekti.Rows.Find(gridProjekti.Rows(gridProjekti.RowSel).Item(0))(0))
+            m = New Projekt(CInt(projekti.Rows.Find(gridProjekti.Rows(gridProjekti.RowSel).Item(0))(0)))
             PolniPodatkeOProjektu(m)
 
             skupni.izbraniProjekt = m
@@ -76,7 +76,7 @@ Public Class cProjekt
             Dim con As New cone(m)
             con.Pridobi()
             If con.Rows.Count > 0 Then
-                skupni.izbranaCona = New Cona(m, con.Rows(0).Item(0))
+                skupni.izbranaCona = New Cona(m, CInt(con.Rows(0).Item(0)))
             Else
                 skupni.izbranaCona = Nothing
             End If
@@ -163,7 +163,7 @@ Public Class cProjekt
             Me.txtTempProjekt.MyText = ""
             Me.txtTempPrim.MyText = ""
             Me.txtProjektant.MyText = ""
-            Me.txtProjektant.MyText = ""
+            Me.txtLocationDsp.MyText = ""
             Me.txtPodjetje.MyText = ""
             Me.txtStElaborata.MyText = ""
             Me.txtIzdelovalec.MyText = ""
@@ -406,7 +406,7 @@ Public Class cProjekt
     End Sub
 
     Private Sub lblLokacija_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblLokacija.Click
-        If Not pEditMode Then
+        If Not pEditMode OrElse m("idKoordinate") < 1000 Then
             Return
         End If
 
@@ -652,7 +652,8 @@ Public Class cProjekt
             m.NewExport(dsm)
 
             With dsm.Tables("Projekt")
-                .Rows(0).Item("Stavba") += String.Format(" -Copy{0:d.M.yyyy H:mm}", Now)
+                Dim tail As String = String.Format(" -Copy{0:d.M.yyyy H:mm}", Now)
+                .Rows(0).Item("Stavba") = Strings.Left(.Rows(0).Item("Stavba").ToString, 100 - tail.Length) & tail
                 .Rows(0).Item("unid") = Guid.NewGuid
                 .Rows(0).Item("Datum") = Date.Today
             End With

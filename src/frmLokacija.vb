@@ -91,6 +91,7 @@ Public Class frmLokacija
             Catch ex As Exception
                 MsgBox(ex.Message)
                 Me.Close()
+                Return
             End Try
 
         End If
@@ -204,7 +205,6 @@ Public Class frmLokacija
 
         If pLokacija("ZemSirina") = 0 Then
             txtLatitude.MyText = ""
-            txtLatitude.MyText = text
         Else
             txtLatitude.MyText = pLokacija("ZemSirina")
         End If

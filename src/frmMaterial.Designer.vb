@@ -192,7 +192,7 @@ Partial Class frmMaterial
         Me.txtdr.MyBackColor = System.Drawing.Color.White
         Me.txtdr.MyForeColor = System.Drawing.SystemColors.WindowText
         Me.txtdr.MyReadOnly = False
-        Me.txtdr.MyText = "0,07"
+        Me.txtdr.MyText = CStr(0.07)
         Me.txtdr.Name = "txtdr"
         Me.txtdr.SelectOnEnter = False
         Me.txtdr.Size = New System.Drawing.Size(104, 16)
@@ -403,9 +403,9 @@ Partial Class frmMaterial
         '
         Me.txtLamb.BackColor = System.Drawing.SystemColors.Window
         Me.txtLamb.CheckInput = True
-        Me.txtLamb.ErrorMessage = "Naziv je obvezno vnoso polje"
+        Me.txtLamb.ErrorMessage = "Toplotna prevodnost je obvezno vnoso polje"
         Me.txtLamb.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
-        Me.txtLamb.InputFormat = BravoLor.cTextBox.eInputFormat.Niz
+        Me.txtLamb.InputFormat = BravoLor.cTextBox.eInputFormat.SteviloZDecimalko
         Me.txtLamb.LineColor = System.Drawing.Color.FromArgb(CType(CType(193, Byte), Integer), CType(CType(206, Byte), Integer), CType(CType(213, Byte), Integer))
         Me.txtLamb.Location = New System.Drawing.Point(226, 104)
         Me.txtLamb.MaxLength = 20

@@ -108,7 +108,6 @@ Partial Class frmPrintElaborat
         Me.btnDatum.Name = "btnDatum"
         Me.btnDatum.Tag = "8"
         Me.btnDatum.Text = "Location and date"
-        Me.btnDatum.Visible = False
         '
         'ImageList1
         '

@@ -61,7 +61,7 @@ Public Class frmPrintElaborat
         ' The construction list stays in the same portrait section, so a page break character
         ' (form feed) is enough here instead of a new section.
         txPrint.Selection.Text = Chr(12)
-        DodajHeader("2.LIST OF BUILDING CONTRUCTIONS")
+        DodajHeader("2.LIST OF BUILDING CONSTRUCTIONS")
 
         PolniNaPoljaRTFKonstrukcije()
         PolniNaPoljaRTFKonstrukcijeTla()
@@ -380,7 +380,7 @@ Public Class frmPrintElaborat
                         tmpTable.Rows.Remove()
                     End If
                 Next
-            ElseIf tmpTable.Rows.Count - 1 < konst.Sloji.Rows.Count Then
+            ElseIf tmpTable.Rows.Count - 1 <= konst.Sloji.Rows.Count Then
                 ' The template's data-row count is Rows.Count - 1, so this adds exactly the
                 ' missing rows. For example, a 3-row template with 5 layers gets 5 - 3 + 1 = 3 new
                 ' rows, for 6 in total.
@@ -436,7 +436,7 @@ Public Class frmPrintElaborat
                 End If
                 tmpTable.Cells.GetItem(tmp, 1).Text = visinaSloja & PretvoriVNiz(konst.Sloji.Rows(i).Item(2), "#0.##")
                 tmpTable.Cells.GetItem(tmp, 2).Text = PretvoriVNiz(konst.Sloji.Rows(i).Item(3), "#0.##")
-                tmpTable.Cells.GetItem(tmp, 3).Text = Format(konst.Sloji.Rows(i).Item(4), "#0.###")
+                tmpTable.Cells.GetItem(tmp, 3).Text = PretvoriVNiz(konst.Sloji.Rows(i).Item(4), "#0.###")
                 tmpTable.Cells.GetItem(tmp, 4).Text = PretvoriVNiz(konst.Sloji.Rows(i).Item(6), "#0.##")
                 tmp = tmp + 1
             Next
@@ -588,7 +588,7 @@ Public Class frmPrintElaborat
                 For i As Int16 = 0 To aon.Rows.Count - 1
                     tmpTable.Cells.GetItem(i + 2, 1).Text = PretvoriVNiz(aon.Rows(i).Item(0), "#0.##")
                     tmpTable.Cells.GetItem(i + 2, 2).Text = PretvoriVNiz(aon.Rows(i).Item(1), "#0.##")
-                    tmpTable.Cells.GetItem(i + 2, 3).Text = PretvoriVNiz(aon.Rows(i).Item(3), "#0.##")
+                    tmpTable.Cells.GetItem(i + 2, 3).Text = PretvoriVNiz(aon.Rows(i).Item(2), "#0.##")
                     tmpTable.Cells.GetItem(i + 2, 4).Text = PretvoriVNiz(aon.Rows(i).Item(3), "#0.##")
                     tmpTable.Cells.GetItem(i + 2, 5).Text = PretvoriVNiz(aon.Rows(i).Item(4), "#0.##")
                 Next

@@ -127,8 +127,8 @@ Partial Class frmPrintStavba
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.ClientSize = New System.Drawing.Size(710, 318)
-        Me.Controls.Add(Me.tbarPobude)
         Me.Controls.Add(Me.txPrint)
+        Me.Controls.Add(Me.tbarPobude)
         Me.Name = "frmPrintStavba"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "frmPrint"

@@ -76,8 +76,8 @@ Public Class transform
                     Dim zemsirina As Integer
                     Dim faktor As String
                     zemsirina = dr.GetValue(0)
-                    ' A null Faktorji cannot be converted to String and stops the pass with an
-                    ' exception. Rows handled before it stay updated.
+                    ' A null Faktorji is skipped: a pass stopped halfway could not be run again.
+                    If IsDBNull(dr.GetValue(1)) Then Continue While
                     faktor = dr.GetValue(1)
                     UpdateFaktor(zemsirina, pretvoriFaktor(faktor))
                 End While
@@ -85,6 +85,7 @@ Public Class transform
         Catch ex As Exception
             Throw New System.Exception("Get factors" & vbLf & ex.Message)
         Finally
+            If dr IsNot Nothing Then dr.Close()
         End Try
     End Sub
 
@@ -101,6 +102,7 @@ Public Class transform
                     Dim zemsirina As Integer
                     Dim faktor As String
                     zemsirina = dr.GetValue(0)
+                    If IsDBNull(dr.GetValue(1)) Then Continue While
                     faktor = dr.GetValue(1)
                     UpdateKoordinata(zemsirina, pretvoriFaktor(faktor))
                 End While
@@ -108,6 +110,7 @@ Public Class transform
         Catch ex As Exception
             Throw New System.Exception("Get koo" & vbLf & ex.Message)
         Finally
+            If dr IsNot Nothing Then dr.Close()
         End Try
     End Sub
 

@@ -122,6 +122,7 @@ Public Class wizTPKonstrukcija
             ' The image path is resolved relative to the current working directory.
             objButton.BackgroundImage = Image.FromFile(CStr("." + tp.Rows(intCounter).Item("PotSlika")))
             objButton.BackgroundImageLayout = ImageLayout.Center
+            objButton.Text = CStr(tp.Rows(intCounter).Item("Naziv")) : objButton.TextAlign = ContentAlignment.BottomCenter
             AddHandler objButton.Click, AddressOf Me.btns_Click
             Me.pnlSelectImages.Controls.Add(objButton)
         Next
@@ -275,7 +276,7 @@ Public Class wizTPKonstrukcija
         ' Thickness entries in ts.debeline use "." as the decimal mark, so it is swapped for the
         ' current culture's separator before CDbl. The value is then divided by 10 to go from the
         ' mm shown to the stored unit; for example "100" gives 10.
-        Me.tpSlojIzolacija.debelina = CDbl(Me.ts.debeline.Item(Id).Replace(".", s)) / 10
+        Me.tpSlojIzolacija.debelina = CDbl(Me.ts.debeline(Id).Replace(".", s)) / 10
         Me.txtDebelina.MyText = naziv
     End Sub
 
