@@ -467,14 +467,22 @@ Namespace Global.TXTextControl
             End Try
         End Sub
 
+        ' The preview shows the pages drawn as the printer gets them; it needs no printer (Mono's
+        ' print preview does).
         Public Sub PrintPreview(docName As String)
-            Try
-                Using dlg As New PrintPreviewDialog With {.Document = MakePrintDocument(docName), .WindowState = FormWindowState.Maximized}
-                    dlg.ShowDialog(Me)
-                End Using
-            Catch ex As InvalidPrinterException
-                MessageBox.Show(ex.Message, docName)
-            End Try
+            Using dlg As New Form With {.Text = docName, .WindowState = FormWindowState.Maximized, .AutoScroll = True, .BackColor = Color.Gray}
+                Dim y = 10
+                For Each pg In Paginate()
+                    Dim bmp As New Bitmap(pg.W, pg.H)
+                    Using g = Graphics.FromImage(bmp)
+                        g.Clear(Color.White)
+                        Output.DrawPage(g, pg)
+                    End Using
+                    dlg.Controls.Add(New PictureBox With {.Image = bmp, .Size = bmp.Size, .Location = New Point(10, y)})
+                    y += pg.H + 10
+                Next
+                dlg.ShowDialog(Me)
+            End Using
         End Sub
 #End Region
     End Class
