@@ -473,6 +473,7 @@ Partial Public Class cCona
             ' acting on the deleted record.
             j = Nothing
             skupni.izbranaCona = j
+            skupni.NaslovnaVrstica(Me) = skupni.eNaslovTip.Projekt
             PolniPodatkeOConi()
         End If
     End Sub

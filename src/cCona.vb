@@ -114,8 +114,8 @@ Partial Public Class cCona
         ' GENERIRAJ CONE
         PolniPodatkeOConi()
 
-        ' Edit and Delete stay hidden until a grid row is selected. AfterSelChange shows them.
-        SkrijPrikaziGumbe(False)
+        ' Edit and Delete are shown only with a zone selected; AfterSelChange shows them later.
+        SkrijPrikaziGumbe(j IsNot Nothing)
 
         ' Template projects cannot be edited.
         btnUredi.Enabled = Not isTempleteProjekt
