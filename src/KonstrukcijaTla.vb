@@ -789,7 +789,7 @@ Public Class KonstrukcijaTla
     ''' <summary>
     ''' Status 1 and 2 save the layer and 3 deletes it; any other value is skipped. Only a status 1
     ''' save reloads pSloji, so after status 2 or 3 changes pSloji keeps its earlier rows.
-    ''' pTempSloji is not cleared here.
+    ''' pTempSloji is cleared, so a later Shrani does not save these layers again over newer edits.
     ''' </summary>
     Private Sub ShraniSloje()
         Dim refresh As Boolean = False
@@ -810,6 +810,7 @@ Public Class KonstrukcijaTla
             End Select
         End While
 
+        pTempSloji.Clear()
         If refresh Then
             pSloji.Pridobi()
         End If

@@ -50,13 +50,14 @@ Partial Public Class cKonstrukcijaTla
     Private Sub mnuShranjena_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuShranjena.Click
         Dim frm As New pickKonstrukcijeTla
         Dim titleHeigth As Short
+        ' The form holding this view; Form.ActiveForm is Nothing where no window manager reports one.
+        Dim okno As Form = FindForm()
         frm.parControl = Me
         ' The outer height minus the client height is the title bar plus borders. For example, 600
         ' minus 570 minus 3 gives 27.
-        titleHeigth = Form.ActiveForm.Height - Form.ActiveForm.ClientSize.Height - 3
-        ' The button's screen position is built by adding each container's offset. Form.ActiveForm
-        ' must not be Nothing here.
-        Dim p2 As New Point(btnNov.Left + pnlSeznam.Left + Parent.Left + Form.ActiveForm.Left + 4, btnNov.Bottom + pnlSeznam.Top + Parent.Top + Form.ActiveForm.Top + titleHeigth)
+        titleHeigth = okno.Height - okno.ClientSize.Height - 3
+        ' The button's screen position is built by adding each container's offset.
+        Dim p2 As New Point(btnNov.Left + pnlSeznam.Left + Parent.Left + okno.Left + 4, btnNov.Bottom + pnlSeznam.Top + Parent.Top + okno.Top + titleHeigth)
         ' The picker is moved up by its own height, so its bottom edge lines up with the button's
         ' bottom.
         p2.Offset(0, -1 * frm.Height)

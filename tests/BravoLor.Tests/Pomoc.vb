@@ -14,9 +14,7 @@ Public Module Pomoc
 
     ''' <summary>Starts the program past the start screen: a new database and the main window.</summary>
     Public Function OdpriOsnovni() As Osnovni
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            f.Close()
-        Next
+        ZapriOkna()
         Baza.NovaBaza()
         skupni.izbraniProjekt = Nothing
         skupni.izbranaCona = Nothing
@@ -28,6 +26,13 @@ Public Module Pomoc
         Application.DoEvents()
         Return o
     End Function
+
+    ''' <summary>Closes the windows an earlier test left open.</summary>
+    Public Sub ZapriOkna()
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            f.Close()
+        Next
+    End Sub
 
     ''' <summary>Runs the handler a click on the control would run.</summary>
     Public Sub Klikni(ByVal lastnik As Object, ByVal handler As String, Optional ByVal sender As Object = Nothing)

@@ -17,6 +17,7 @@ Public Class ZagonTest
 
     <Fact>
     Public Sub StartOpensTheMainWindowAfterTheUpdateCheckFails()
+        Pomoc.ZapriOkna()
         Baza.NovaBaza()
         Dim zacetni As New ZacetniEkran()
         zacetni.Show()
@@ -35,6 +36,7 @@ Public Class ZagonTest
     <Fact>
     Public Sub StartRunsTheUpdateToolWhenTheDatabaseVersionDiffers()
         Dim mapa As String = AppDomain.CurrentDomain.BaseDirectory
+        Pomoc.ZapriOkna()
         Baza.NovaBaza(IO.Path.Combine(mapa, "BravoLor.db"))
         Baza.Vrednost("UPDATE Verzija SET DBversion = '0.9.0'")
         Environment.CurrentDirectory = mapa
