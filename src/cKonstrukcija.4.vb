@@ -160,10 +160,12 @@ Partial Public Class cKonstrukcija
       _frm.parControl = Me
       _frm.VrstaKonstrukcije = Me.pVrstaKonstrukcije
 
+      ' The form holding this view; Form.ActiveForm is Nothing where no window manager reports one.
+      Dim okno As Form = FindForm()
       ' This is the height of the window frame outside the client area, less 3. For example,
       ' Height 600 and ClientSize.Height 570 give 27.
-      Dim _WindowMenuHeight As Short = Windows.Forms.Form.ActiveForm.Height - Windows.Forms.Form.ActiveForm.ClientSize.Height - 3
-      Dim pozicija As Point = New Point(btnNov.Left + pnlSeznam.Left + Me.Parent.Left + Windows.Forms.Form.ActiveForm.Left + 4, btnNov.Bottom + pnlSeznam.Top + Me.Parent.Top + Windows.Forms.Form.ActiveForm.Top + _WindowMenuHeight)
+      Dim _WindowMenuHeight As Short = okno.Height - okno.ClientSize.Height - 3
+      Dim pozicija As Point = New Point(btnNov.Left + pnlSeznam.Left + Me.Parent.Left + okno.Left + 4, btnNov.Bottom + pnlSeznam.Top + Me.Parent.Top + okno.Top + _WindowMenuHeight)
       ' The popup is shifted up by its own height so it opens above btnNov.
       pozicija.Offset(0, -1 * _frm.Height)
 
