@@ -173,20 +173,9 @@ Public Class cProjekt
 
 #Region "#----Location Methods----#"
     Private Function IzracunjaPozicijoZaPick(ByVal txt As cTextBox) As Drawing.Point
-        Dim padding As Short = Form.ActiveForm.Height - Form.ActiveForm.ClientSize.Height
-
-        'Vpenjanje dolžin Top Left z pozicijo forme na ekranu
-        'Razlaga: plus je zastonj ker je osnoven lokatinon je na levem zgornjem vogalu
-        '         FORMA polovi z razliko med višino in višino clienta
-        '         PANEL plus VSEBINA (ker je fill me samo)
-        '         Container (skupen)
-        '20110929 dodano +3 ker je container_projekti ima pozlejeno name teksta 3
-
-        Dim poz As New Point(txt.Left + Me.Parent.Left + Form.ActiveForm.Left + 3, txt.Top + txt.Height + Me.pnlVsebina.Top + Me.Parent.Top + Form.ActiveForm.Top + padding)
-
         ' Screen position of the box's bottom-left corner, so the popup opens directly under the
         ' field.
-        poz = txt.Parent.PointToScreen(txt.Location)
+        Dim poz As Point = txt.Parent.PointToScreen(txt.Location)
         poz.Offset(0, txt.Height)
 
         Return poz
