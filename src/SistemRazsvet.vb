@@ -1,46 +1,16 @@
-''' <summary>
-''' One lighting system of a project (a row of SistemRazsvet), as the project deletes, exports and imports it.
-''' </summary>
+''' <summary>One lighting system of a project (a row of SistemRazsvet), for one zone or all.</summary>
 Public Class SistemRazsvet
-    Private Const Tabela As String = "SistemRazsvet"
-    Private pId As Integer = -1
-    Private pProjekt As Projekt
-    Private pSistem As New Hashtable
+    Inherits SistemProjekta
 
     ''' <summary>id -1 is a new system, not stored until NewImport.</summary>
     Public Sub New(ByVal projekt As Projekt, ByVal id As Integer)
-        pProjekt = projekt
-        pId = id
+        MyBase.New(projekt, "SistemRazsvet", "lighting system", id)
     End Sub
 
-    Public Sub Brisi()
-        Dim cmd As New OleDb.OleDbCommand("DELETE FROM " & Tabela & " WHERE idSistem = ?", con)
-        cmd.Parameters.Add("idSistem", OleDb.OleDbType.Integer).Value = pId
-        Try
-            cmd.ExecuteNonQuery()
-        Catch ex As Exception
-            Throw New Exception("Delete lighting system" & vbLf & ex.Message)
-        End Try
-    End Sub
-
-    Public Sub NewExport(ByVal eds As DataSet)
-        skupni.IzvoziVrstico(eds, Tabela, "idSistem", pId)
-    End Sub
-
-    ''' <summary>
-    ''' Inserts row rowNum of the exported table (all columns but the id) for the current project and
-    ''' its imported zones.
-    ''' </summary>
-    Public Sub NewImport(ByVal eds As DataSet, ByVal rowNum As Integer)
-        Dim dt As DataTable = eds.Tables(Tabela)
-        For i As Integer = 1 To dt.Columns.Count - 1
-            pSistem(dt.Columns(i).Caption) = dt.Rows(rowNum)(i)
-        Next
-        pSistem("idProjekt") = pProjekt.Id
-        ' The zone is re-pointed to the one the import made of it; 0 or empty (all zones) stays.
+    ''' <summary>The zone is re-pointed to the one the import made of it; 0 or empty (all zones) stays.</summary>
+    Protected Overrides Sub PreslikajUvoz(ByVal sistem As Hashtable)
         Dim idCona As Integer
-        If coneIdMirror.TryGetValue(pSistem("idCona").ToString(), idCona) Then pSistem("idCona") = idCona
-        pId = skupni.VstaviVrstico(Tabela, pSistem)
+        If coneIdMirror.TryGetValue(sistem("idCona").ToString(), idCona) Then sistem("idCona") = idCona
     End Sub
 
 End Class
