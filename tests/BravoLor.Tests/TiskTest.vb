@@ -1,0 +1,163 @@
+Imports System.Reflection
+Imports System.Text.RegularExpressions
+
+''' <summary>The report (frmPrintElaborat) and the other print forms, reached from their views.</summary>
+Public Class TiskTest
+
+    ''' <summary>Runs akcija while a timer hands each open form to odziv, until it answers one (True).</summary>
+    Private Shared Sub Odgovori(ByVal odziv As Func(Of Form, Boolean), ByVal akcija As Action)
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                   If odziv(f) Then t.Stop()
+                               Next
+                           End Sub
+        t.Start()
+        akcija()
+        t.Stop()
+    End Sub
+
+    Private Shared Sub Klik(ByVal f As Form, ByVal tag As String)
+        Dim bar As ToolBar = f.Controls.OfType(Of ToolBar)().First()
+        f.GetType().GetMethod("tbarPobude_ButtonClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f,
+            {bar, New ToolBarButtonClickEventArgs(bar.Buttons.Cast(Of ToolBarButton).First(Function(b) CStr(b.Tag) = tag))})
+    End Sub
+
+    ''' <summary>Export (button 3) through the save dialog into pot as file type tip (0 PDF, 1 Word).</summary>
+    Private Shared Sub Izvozi(ByVal f As Form, ByVal pot As String, ByVal tip As Integer)
+        Odgovori(Function(d)
+                     If d.Text <> "Save As" Then Return False
+                     Dim cb = d.Controls.OfType(Of ComboBox)().ToList()
+                     cb.First(Function(c) c.Items.Count = 2).SelectedIndex = tip
+                     cb.First(Function(c) c.Items.Count <> 2).Text = pot
+                     d.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save").PerformClick()
+                     Return True
+                 End Function, Sub() Klik(f, "3"))
+    End Sub
+
+    ''' <summary>The number of pages the print preview (button 1) shows.</summary>
+    Private Shared Function Predogled(ByVal f As Form) As Integer
+        Dim strani As Integer = 0
+        Odgovori(Function(d)
+                     strani = d.Controls.OfType(Of PictureBox)().Count()
+                     If strani > 0 Then d.Close()
+                     Return strani > 0
+                 End Function, Sub() Klik(f, "1"))
+        Return strani
+    End Function
+
+    Private Shared Function Besedilo(ByVal f As Form) As String
+        Return f.Controls.Find("txPrint", True)(0).Text.Replace(vbCr, "")
+    End Function
+
+    Private Shared Function Odpri(Of T As Form)(ByVal lastnik As Object, ByVal handler As String) As T
+        Pomoc.Klikni(lastnik, handler)
+        Return Application.OpenForms.OfType(Of T)().Last()
+    End Function
+
+    ''' <summary>Row r of the summary's monthly grid as the reports print it: the months and the year, rounded.</summary>
+    Private Shared Function Mesecno(ByVal v As cIzkazStavbe, ByVal r As Integer) As String
+        Return String.Join(vbLf, Enumerable.Range(1, 13).Select(Function(m) Format(v.gridToplotaElektrika(r, m), "#0")))
+    End Function
+
+    <Fact>
+    Public Sub ReportShowsTheProjectAndExportsToPdfAndWord()
+        Dim o As Osnovni = IzkazTest.NovaStavba()
+        ' A boiler and mechanical ventilation (no view enters systems; an imported project brings them).
+        Baza.Vrednost("INSERT INTO SistemOgrevanje (Naziv, idProjekt) VALUES ('Gas boiler', " & skupni.izbraniProjekt.Id & ")")
+        Baza.Vrednost("INSERT INTO SistemPrezrac (Naziv, idTip, idProjekt) VALUES ('AHU', 3, " & skupni.izbraniProjekt.Id & ")")
+        Pomoc.Klikni(o, "lIzkaz_Click")
+        Dim v As cIzkazStavbe = Pomoc.Polje(o, "izkaz")
+        Dim el As frmPrintElaborat = Odpri(Of frmPrintElaborat)(v, "btnElaborat_Click")
+        Odgovori(Function(f)
+                     If TypeOf f IsNot frmKrajPrint Then Return False
+                     CType(f, frmKrajPrint).Kraj = "Maribor" : CType(f, frmKrajPrint).Datum = "01.04.2024"
+                     f.DialogResult = DialogResult.OK
+                     Return True
+                 End Function, Sub() Klik(el, "8"))
+
+        Dim u As Double = Baza.Vrednost("SELECT Ucalc FROM Konstrukcija WHERE Naziv = 'Outer wall'")
+        Dim vsebina() As String = {"Villa Test", "Zone: Living area (111 Single-dwelling building)", "Lime plaster" & vbLf & "2" & vbLf & "0.8",
+            "Hollow clay block" & vbLf & "29" & vbLf & "0.61", "U = " & Format(u, "#0.###"), "Energy need QNH" & vbLf & Mesecno(v, 2),
+            "Delivered heat for heating (Qf,h)" & vbLf & "kWh" & vbLf & Mesecno(v, 5), "Total electricity use (Wf)" & vbLf & "kWh" & vbLf & Mesecno(v, 16),
+            "Place and date: Maribor 01.04.2024"}
+        For Each s As String In vsebina
+            Assert.Contains(s, Besedilo(el))
+        Next
+
+        Dim pot As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        Izvozi(el, pot & ".pdf", 0)
+        Izvozi(el, pot & ".doc", 1)
+        ' The text the PDF's pages draw: the strings of its Tj operators, unescaped.
+        Dim pdf As String = String.Join(vbLf, Regex.Matches(IO.File.ReadAllText(pot & ".pdf", Text.Encoding.GetEncoding(1252)), "\((.*?)\) Tj").Cast(Of Match).Select(
+            Function(m) Regex.Replace(m.Groups(1).Value, "\\([()\\])", "$1")))
+        For Each s As String In vsebina
+            Assert.Contains(s, pdf)
+        Next
+        Dim doc As String = IO.File.ReadAllText(pot & ".doc")
+        Assert.StartsWith("{\rtf", doc)
+        Assert.Contains("Hollow clay block", doc)
+    End Sub
+
+    <Fact>
+    Public Sub ReportPreviewFindAndEdit()
+        Dim o As Osnovni = IzkazTest.NovaStavba()
+        Pomoc.Klikni(o, "lIzkaz_Click")
+        Dim el As frmPrintElaborat = Odpri(Of frmPrintElaborat)(Pomoc.Polje(o, "izkaz"), "btnElaborat_Click")
+
+        Assert.InRange(Predogled(el), 10, 20)
+        Odgovori(Function(f)
+                     If f.Text <> "Find" Then Return False
+                     f.Controls.OfType(Of TextBox)().Single().Text = "Hollow clay block"
+                     f.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+                     Return True
+                 End Function, Sub() Klik(el, "5"))
+        Assert.Equal(el.txPrint.Text.IndexOf("Hollow clay block"), el.txPrint.Selection.Start)
+        Klik(el, "6")
+        Assert.Equal(TXTextControl.EditMode.ReadAndSelect, el.txPrint.EditMode)
+        Assert.True(el.txPrint.TextFields.Cast(Of TXTextControl.TextField).All(Function(f) f.Editable))
+    End Sub
+
+    <Fact>
+    Public Sub BuildingSheetSummaryReportAndCertificateShowTheirValues()
+        Dim o As Osnovni = IzkazTest.NovaStavba()
+        Pomoc.Klikni(o, "lIzkaz_Click")
+        Dim v As cIzkazStavbe = Pomoc.Polje(o, "izkaz")
+        Pomoc.Klikni(o, "lAnaliza_Click")
+
+        Dim st As frmPrintStavba = Odpri(Of frmPrintStavba)(Pomoc.Polje(o, "analiza"), "btnIzpis_Click")
+        For Each s As String In {"100 m²", "400 m³", "340 m²", "0.85 mˉ¹", "Energy for heating (QNH)" & vbLf & v.lblQNH.LabelText & vbLf & v.lblQNH2.LabelText}
+            Assert.Contains(s, Besedilo(st))
+        Next
+        Assert.Equal(1, Predogled(st))
+        Dim iz As frmPrintIzkazStavbe = Odpri(Of frmPrintIzkazStavbe)(v, "btnIzpis_Click")
+        For Each s As String In {v.lblHT_P.LabelText, v.lblQNH.LabelText & vbLf & v.lblQNH2.LabelText, "Energy need for heating (QNH)" & vbLf & "kWh" & vbLf & Mesecno(v, 2)}
+            Assert.Contains(s, Besedilo(iz))
+        Next
+        Dim ik As frmPrintIzkaznica = Odpri(Of frmPrintIzkaznica)(v, "btnIzkaznica_Click")
+        For Each s As String In {"Villa Test", "H'T - specific transmission heat loss coefficient: " & v.lblHT_P.LabelText, "Ljubljana, " & Now.ToString("dd.MM.yyyy")}
+            Assert.Contains(s, Besedilo(ik))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ConstructionAndCondensationSheetsPrintFromTheirViews()
+        Dim o As Osnovni = IzkazTest.NovaStavba()
+        Pomoc.Klikni(o, "lOTlaTla_Click")
+        Dim kt As cKonstrukcijaTla = Pomoc.Polje(o, "konstrukcijeTla")
+        kt.gridKonstrukcije.Select(1, 1)
+        Dim ks As frmPrintKonstSingle = Odpri(Of frmPrintKonstSingle)(kt, "btnAnaliza_Click")
+        Dim u As Double = Baza.Vrednost("SELECT Ucalc FROM KonstrukcijaTla WHERE Naziv = 'Slab on ground'")
+        Assert.Contains("Slab on ground", Besedilo(ks))
+        Assert.Contains("Expanded polystyrene (EPS)" & vbLf & "10" & vbLf & "0.039" & vbLf & "18" & vbLf & "U = " & Format(u, "#0.###"), Besedilo(ks))
+
+        Pomoc.Klikni(o, "lKonstrukcije_Click", o.lOZunanje)
+        o.comKonstrukcije.gridKonstrukcije.Select(1, 1)
+        Pomoc.Klikni(o.comKonstrukcije, "btnAnaliza_Click")
+        Dim kd As frmPrint = Odpri(Of frmPrint)(o.pnlBody.Controls(0), "btnPrint_Click")
+        For Each s As String In {"Hollow clay block" & vbLf & "29", "External temperature (°C)" & vbLf & vbLf & "0.3" & vbLf & "1.9", "Condensation in the construction: No condensation"}
+            Assert.Contains(s, Besedilo(kd))
+        Next
+    End Sub
+
+End Class
