@@ -2,11 +2,7 @@ Imports K = BravoLor.Tests.KonstrukcijeTest
 
 ''' <summary>Issue 8: the condensation analysis of a construction (EN ISO 13788, monthly).</summary>
 Public Class AnalizaKonstrukcijeTest
-    Implements IDisposable
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Pomoc.ZapriOkna()
-    End Sub
+    Inherits ZapiraOkna
 
     Private Shared Function Psat(ByVal t As Double) As Double
         Return If(t >= 0, 610.5 * Math.Exp(17.269 * t / (237.3 + t)), 610.5 * Math.Exp(21.875 * t / (265.5 + t)))
@@ -76,7 +72,7 @@ Public Class AnalizaKonstrukcijeTest
         Pomoc.Klikni(o.pnlBody.Controls.OfType(Of cAnalizaKonstrukcije)().Single(), "btnNazaj_Click")
         v.gridKonstrukcije.Select(1, 1)
         Pomoc.Klikni(v, "btnUredi_Click")
-        Pomoc.Klikni(v, "pickSkupinaMat_Click") : K.Izberi(Of pickVrstaMat)("Building materials")
+        Pomoc.Klikni(v, "pickSkupinaMat_Click") : Pomoc.Izberi("Building materials")
         K.Sloj(v, "Membranes and foils", "Bituminous membrane", 0.4)
         Dim a As cAnalizaKonstrukcije = Analiziraj(o, v)
         Assert.True({11, 12, 1, 2, 3}.All(Function(m) v.k.MaMesec(m) > 0))

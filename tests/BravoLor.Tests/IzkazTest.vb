@@ -21,19 +21,11 @@ Public Class IzkazTest
     ''' wall, a south window, a flat roof and a slab on ground, saved as their views save them, and selected.
     ''' </summary>
     Friend Shared Function NovaStavba() As Osnovni
-        Dim o As Osnovni = Pomoc.OdpriOsnovni()
-        Dim p As New Projekt(True)
-        p("Stavba") = "Villa Test" : p("Kraj") = "Ljubljana" : p("idKoordinate") = 1
-        p.Shrani()
-        p = New Projekt(CInt(Baza.Vrednost("SELECT max(idProjekt) FROM Projekt")))
-        skupni.izbraniProjekt = p
-        Dim c As New Cona(p, True)
-        c("Cona") = "Living area" : c("idNamembnost") = 2 : c("NetoVolumen") = 250 : c("BrutoVolumen") = 400 : c("NetoPovrsina") = 100
-        c("NotranjiViri") = 4 : c("NotranjiViriP") = 4 : c("idNacinGradnje") = 3 : c("idPrezracevanje") = 3
-        c("KolZraka") = 125 : c("KolZrakaP") = 125 : c("Vc") = 60 : c("VcP") = 80
-        c.Shrani()
-        c = New Cona(p, c.Id)
-        skupni.izbranaCona = c
+        Dim o As Osnovni = Pomoc.OdpriCono("Villa Test", "Living area", Sub(z)
+            z("BrutoVolumen") = 400 : z("NotranjiViri") = 4 : z("NotranjiViriP") = 4 : z("idPrezracevanje") = 3
+            z("KolZraka") = 125 : z("KolZrakaP") = 125 : z("Vc") = 60 : z("VcP") = 80
+        End Sub)
+        Dim p As Projekt = skupni.izbraniProjekt, c As Cona = skupni.izbranaCona
         Dim zid As New Konstrukcija(p, c, True)
         zid("Naziv") = "Outer wall" : zid("idTipKonstrukcije") = 1 : zid("Rai") = 0.13 : zid("Rae") = 0.04 : zid("Povrsina") = 120.0 : zid("Smer") = "S"
         Sloj(zid, 10, 2, 0) : Sloj(zid, 6, 29, 0) : Sloj(zid, 18, 5, 0)
@@ -50,7 +42,6 @@ Public Class IzkazTest
         Dim okno As New Okno(p, c, True)
         okno("Naziv") = "Window S" : okno("idTipKonstrukcije") = 7 : okno("Povrsina") = 20.0 : okno("Ucalc") = 1.1 : okno("Smer") = "S" : okno("Status") = CByte(1)
         okno.Shrani()
-        o.Osvezi()
         Return o
     End Function
 
@@ -59,7 +50,8 @@ Public Class IzkazTest
         Return {"Konstrukcija", "KonstrukcijaTla", "Okno"}.Sum(Function(t) CDbl(Baza.Vrednost("SELECT SUM(Ucalc * Povrsina) FROM " & t & " WHERE idProjekt = " & skupni.izbraniProjekt.Id)))
     End Function
 
-    Private Shared Function Izkaz(ByVal o As Osnovni) As cIzkazStavbe
+    ''' <summary>The summary view, reached from the main window.</summary>
+    Friend Shared Function Izkaz(ByVal o As Osnovni) As cIzkazStavbe
         Pomoc.Klikni(o, "lIzkaz_Click")
         Return Pomoc.Polje(o, "izkaz")
     End Function
@@ -117,10 +109,7 @@ Public Class IzkazTest
     <Fact>
     Public Sub ProjectWithoutZoneGetsTheMessage()
         Dim o As Osnovni = Pomoc.OdpriOsnovni()
-        Dim p As New Projekt(True)
-        p("Stavba") = "Empty" : p("idKoordinate") = 1
-        p.Shrani()
-        skupni.izbraniProjekt = New Projekt(CInt(Baza.Vrednost("SELECT max(idProjekt) FROM Projekt")))
+        Pomoc.NovProjekt("Empty")
 
         Dim v As cIzkazStavbe = Izkaz(o)
         Pomoc.Klikni(o, "lAnaliza_Click")

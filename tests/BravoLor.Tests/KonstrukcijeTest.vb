@@ -1,36 +1,16 @@
 ''' <summary>Issue 7: a heated zone's constructions: layers and U, save, restart, copies, library, entered U, print.</summary>
 Public Class KonstrukcijeTest
-    Implements IDisposable
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Pomoc.ZapriOkna()
-    End Sub
+    Inherits ZapiraOkna
 
     ''' <summary>A project in Ljubljana with a heated zone, saved as their views save them; the zone's facades shown.</summary>
     Friend Shared Function OdpriKonstrukcije(ByRef o As Osnovni) As cKonstrukcija
-        o = Pomoc.OdpriOsnovni()
-        Dim p As New Projekt(True)
-        p("Stavba") = "House" : p("idKoordinate") = 1
-        p.Shrani()
-        Dim c As New Cona(New Projekt(CInt(Baza.Vrednost("SELECT max(idProjekt) FROM Projekt"))), True)
-        c("Cona") = "Dwelling" : c("idNamembnost") = 2
-        c.Shrani()
-        Return Prikazi(o, c.Projekt.Id, c.Id)
+        o = Pomoc.OdpriCono()
+        Return Pogled(o, o.lOZunanje)
     End Function
 
-    ''' <summary>The program closed and started again on the same database.</summary>
+    ''' <summary>The program closed and started again on the same database, the project chosen; its facades shown.</summary>
     Friend Shared Function Ponovno(ByRef o As Osnovni) As cKonstrukcija
-        Dim p As Integer = skupni.izbraniProjekt.Id, c As Integer = skupni.izbranaCona.Id
-        Pomoc.ZapriOkna()
-        skupni.con.Close()
-        o = New Osnovni()
-        o.Show()
-        Return Prikazi(o, p, c)
-    End Function
-
-    Private Shared Function Prikazi(ByVal o As Osnovni, ByVal p As Integer, ByVal c As Integer) As cKonstrukcija
-        skupni.izbraniProjekt = New Projekt(p)
-        skupni.izbranaCona = New Cona(skupni.izbraniProjekt, c)
+        o = Pomoc.Ponovno("House")
         Return Pogled(o, o.lOZunanje)
     End Function
 
@@ -39,18 +19,10 @@ Public Class KonstrukcijeTest
         Return o.comKonstrukcije
     End Function
 
-    ''' <summary>Clicks the row of the open pick list T whose column col shows besedilo.</summary>
-    Friend Shared Sub Izberi(Of T As Form)(ByVal besedilo As String, Optional ByVal col As Integer = 1)
-        Dim f As T = Application.OpenForms.OfType(Of T)().Last()
-        Dim g As C1.Win.C1FlexGrid.C1FlexGrid = Pomoc.Polje(f, "_Grid")
-        g.Select(g.FindRow(besedilo, 0, col, False, True, False), col)
-        Pomoc.Klikni(f, "Grid_Click")
-    End Sub
-
     ''' <summary>Picks group and material (of the kind shown), the thickness, then presses gumb.</summary>
     Friend Shared Sub Sloj(ByVal v As cKonstrukcija, ByVal skupina As String, ByVal material As String, ByVal cm As Double, Optional ByVal gumb As String = "btnDodajSloj_Click")
-        Pomoc.Klikni(v, "pickMatVSkupini_Click") : Izberi(Of pickSkupinaMat)(skupina)
-        Pomoc.Klikni(v, "pickMaterial_Click") : Izberi(Of pickMat)(material)
+        Pomoc.Klikni(v, "pickMatVSkupini_Click") : Pomoc.Izberi(skupina)
+        Pomoc.Klikni(v, "pickMaterial_Click") : Pomoc.Izberi(material)
         v.txtDebelina.MyText = cm.ToString()
         Pomoc.Klikni(v, gumb)
     End Sub
@@ -60,28 +32,7 @@ Public Class KonstrukcijeTest
         Pomoc.Klikni(v, "nmuNova_Click")
         v.txtNaziv.MyText = naziv
         v.txtPovrsina.MyText = "20"
-        If v.txtSmer.Visible Then Pomoc.Klikni(v, "pickSmer_Click") : Izberi(Of pickSmer)("S", 0)
-    End Sub
-
-    ''' <summary>Runs odpri, which shows the modal dialog T, and dejanje on it; a failure there closes it and is thrown here.</summary>
-    Friend Shared Sub VDialogu(Of T As Form)(ByVal odpri As Action, ByVal dejanje As Action(Of T))
-        Dim napaka As Exception = Nothing
-        Dim ura As New Timer With {.Interval = 50}
-        AddHandler ura.Tick, Sub()
-            Dim f As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
-            If f Is Nothing OrElse Not f.Visible Then Return
-            ura.Stop()
-            Try
-                dejanje(f)
-            Catch ex As Exception
-                napaka = ex
-                f.Close()
-            End Try
-        End Sub
-        ura.Start()
-        odpri()
-        ura.Stop()
-        If napaka IsNot Nothing Then Throw napaka
+        If v.txtSmer.Visible Then Pomoc.Klikni(v, "pickSmer_Click") : Pomoc.Izberi("S", 0)
     End Sub
 
     Private Shared Function Sloji(ByVal v As cKonstrukcija) As String
@@ -159,7 +110,7 @@ Public Class KonstrukcijeTest
         OdpriKonstrukcije(o)
         Dim v As cKonstrukcija = Pogled(o, o.lOStrehe)
         Pomoc.Klikni(v, "mnuShranjena_Click")
-        Izberi(Of pickKonstrukcije)("Flat roof: concrete slab 20 cm + EPS 24 cm")
+        Pomoc.Izberi("Flat roof: concrete slab 20 cm + EPS 24 cm")
         Pomoc.Klikni(v, "btnPotrdi_Click")
         Dim id As Integer = v.k.Id
         Assert.Equal(CLng(skupni.izbranaCona.Id), Vrednost("idCona", id))
@@ -188,9 +139,9 @@ Public Class KonstrukcijeTest
         druga.Shrani()
         Dim v As cKonstrukcija = Pogled(o, o.lOStrehe)
         Nova(v, "Ceiling")
-        Pomoc.Klikni(v, "pickTip_Click") : Izberi(Of pickTipKonstrukcije)("Ceiling towards unheated attic")
-        Pomoc.Klikni(v, "pickConaPovezana_Click") : Izberi(Of pickCone)("Flat 2")
-        VDialogu(Of frmTempVlaznost)(Sub() Pomoc.Klikni(v, "pickTempVlaznost_Click"), Sub(f)
+        Pomoc.Klikni(v, "pickTip_Click") : Pomoc.Izberi("Ceiling towards unheated attic")
+        Pomoc.Klikni(v, "pickConaPovezana_Click") : Pomoc.Izberi("Flat 2")
+        Pomoc.VDialogu(Of frmTempVlaznost)(Sub() Pomoc.Klikni(v, "pickTempVlaznost_Click"), Sub(f)
             f.txtTemp.Text = "22"
             f.txtVlaznost.Text = "120"
             Pomoc.Klikni(f, "btnVsi_Click")

@@ -1,59 +1,15 @@
 ''' <summary>Ground constructions of a heated zone: the floor view reached from the main window.</summary>
 Public Class KonstrukcijeTlaTest
-    Implements IDisposable
+    Inherits ZapiraOkna
 
-    ''' <summary>Closes the program's windows, so the next test (e.g. of the start) finds none.</summary>
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Zapri()
-    End Sub
-
-    Friend Shared Sub Zapri()
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            f.Close()
-        Next
-    End Sub
-
-    ''' <summary>The program's start with a project at Ljubljana (-13 °C) and a heated zone (20 °C), both selected.</summary>
-    Friend Shared Function OdpriCono() As Osnovni
-        Dim o As Osnovni = OdpriOsnovni()
-        Dim p As New Projekt(True)
-        p("Stavba") = "House" : p("idKoordinate") = 1 : p("Drzava") = "Slovenia" : p("Kraj") = "Ljubljana"
-        p.Shrani()
-        skupni.izbraniProjekt = New Projekt(CInt(Baza.Vrednost("SELECT MAX(idProjekt) FROM Projekt")))
-        Dim c As New Cona(skupni.izbraniProjekt, True)
-        c("Cona") = "Dwelling" : c("idNamembnost") = 2 : c("idNacinGradnje") = 3 : c("idPrezracevanje") = 1
-        c("NetoVolumen") = 250 : c("NetoPovrsina") = 100 : c("RefPovrsina") = 100
-        c.Shrani()
-        skupni.izbranaCona = New Cona(skupni.izbraniProjekt, c.Id)
-        o.Osvezi()
-        Return o
-    End Function
-
-    ''' <summary>A new start of the program on the same database, the project chosen in the projects view.</summary>
-    Friend Shared Function Ponovno() As Osnovni
-        Zapri()
-        skupni.izbraniProjekt = Nothing : skupni.izbranaCona = Nothing
-        Dim o As New Osnovni()
-        o.Show() : Application.DoEvents()
-        Dim g As C1.Win.C1FlexGrid.C1FlexGrid = CType(o.pnlBody.Controls(0), cProjekt).gridProjekti
-        g.Select(g.FindRow("House", 1, 1, False, True, False), 1)
-        o.Osvezi()
-        Return o
-    End Function
-
-    ''' <summary>Clicks the row showing tekst in the open pop-up list.</summary>
-    Friend Shared Sub Izberi(ByVal tekst As String)
-        Application.DoEvents()
-        Dim f As Form = Application.OpenForms.Cast(Of Form)().Last(Function(x) x.GetType().Name.StartsWith("pick"))
-        Dim g As C1.Win.C1FlexGrid.C1FlexGrid = Polje(f, "_Grid")
-        g.Select(Enumerable.Range(0, g.Cols.Count).Select(Function(c) g.FindRow(tekst, 0, c, False, True, False)).Max(), 0)
-        Klikni(f, "Grid_Click")
-    End Sub
-
-    Private Shared Function Odpri() As cKonstrukcijaTla
-        Dim o As Osnovni = OdpriCono()
+    ''' <summary>The floor view, reached from the main window.</summary>
+    Friend Shared Function Pogled(ByVal o As Osnovni) As cKonstrukcijaTla
         Klikni(o, "lOTlaTla_Click")
         Return CType(o.pnlBody.Controls(0), cKonstrukcijaTla)
+    End Function
+
+    Private Shared Function Odpri() As cKonstrukcijaTla
+        Return Pogled(OdpriCono())
     End Function
 
     Private Shared Sub Nova(ByVal v As cKonstrukcijaTla, ByVal tip As String, ByVal povrsina As String, ByVal obseg As String)
@@ -164,9 +120,7 @@ Public Class KonstrukcijeTlaTest
         DodajSloj(v, "Thermal insulation", "Extruded polystyrene (XPS)", "10")
         Klikni(v, "btnPotrdi_Click")
 
-        Dim o As Osnovni = Ponovno()
-        Klikni(o, "lOTlaTla_Click")
-        v = CType(o.pnlBody.Controls(0), cKonstrukcijaTla)
+        v = Pogled(Ponovno("House"))
         v.gridKonstrukcije.Select(1, 1)
         Assert.Equal("100", v.txtPovrsina.MyText)
         Assert.Equal(3, v.gridSloji.Rows.Count)

@@ -22,7 +22,7 @@ Public Class KontroleTest
 
     ' Types into a box at its end; a key the box refuses is not inserted.
     Private Shared Sub Tipkaj(ByVal polje As cTextBox, ByVal besedilo As String)
-        Dim tb As TextBox = Pomoc.Polje(polje, "_TextBox1")
+        Dim tb As TextBox = Pomoc.Polje(polje, "TextBox1")
         tb.SelectionStart = tb.TextLength
         For Each c As Char In besedilo
             Dim e As New KeyPressEventArgs(c)
@@ -36,11 +36,11 @@ Public Class KontroleTest
         Dim v As cProjekt = ProjektiTest.Pogled(Pomoc.OdpriOsnovni())
         ProjektiTest.NovProjekt(v, "Zeta", "Koper")
         ProjektiTest.NovProjekt(v, "Alpha", "Wien")
-        Dim g As C1FlexGrid = ProjektiTest.K(v, "gridProjekti")
+        Dim g As C1FlexGrid = Pomoc.Polje(v, "gridProjekti")
 
         Klikni(g, 2, 1)
         Assert.Equal("Zeta", skupni.izbraniProjekt("Stavba"))
-        Assert.Equal("Slovenia/Koper", ProjektiTest.K(v, "txtLokacija").MyText)
+        Assert.Equal("Slovenia/Koper", Pomoc.Polje(v, "txtLokacija").MyText)
 
         Klikni(g, 0, 1)
         Assert.Equal({"Alpha", "Library of constructions (TERMO)", "Zeta"}, {g(1, 1), g(2, 1), g(3, 1)})
@@ -48,11 +48,11 @@ Public Class KontroleTest
 
         Dogodek(g, "OnKeyDown", New KeyEventArgs(Keys.Up))
         Assert.True(skupni.isTempleteProjekt)
-        Assert.False(ProjektiTest.K(v, "btnUredi").Enabled)
+        Assert.False(Pomoc.Polje(v, "btnUredi").Enabled)
 
         Klikni(g, 1, 1, True)
         Assert.Equal("Alpha", skupni.izbraniProjekt("Stavba"))
-        Assert.True(ProjektiTest.K(v, "btnPotrdi").Visible)
+        Assert.True(Pomoc.Polje(v, "btnPotrdi").Visible)
     End Sub
 
     <Fact>
@@ -61,22 +61,21 @@ Public Class KontroleTest
         Dim sep As String = Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
         Dim vneseno As String = Nothing
         Pomoc.Klikni(v, "mnuNov_Click")
-        ProjektiTest.KoSeOdpre("frmLokacija", Sub(f)
-                                                  Tipkaj(ProjektiTest.K(f, "txtDrzava"), "Italy")
-                                                  Tipkaj(ProjektiTest.K(f, "txtTempPrim"), "2a1.5")
-                                                  Tipkaj(ProjektiTest.K(f, "txtTempProjekt"), "-1,5-")
-                                                  Tipkaj(ProjektiTest.K(f, "txtLatitude"), "47")
-                                                  vneseno = ProjektiTest.K(f, "txtTempPrim").MyText & " " & ProjektiTest.K(f, "txtTempProjekt").MyText
-                                                  Pomoc.Klikni(f, "btnOK_Click")
-                                                  Tipkaj(ProjektiTest.K(f, "txtKraj"), "Trieste")
-                                                  Pomoc.Klikni(f, "btnOK_Click")
-                                              End Sub)
         Pomoc.Klikni(v, "pickLokacija_Click")
-        ProjektiTest.IzberiVrstico(Of pickLokacije)("lokacijeGrid", "<New Location>", 1, "obcineGrid_Click")
+        Pomoc.VDialogu(Of frmLokacija)(Sub() Pomoc.Izberi("<New Location>", 1), Sub(f)
+            Tipkaj(Pomoc.Polje(f, "txtDrzava"), "Italy")
+            Tipkaj(Pomoc.Polje(f, "txtTempPrim"), "2a1.5")
+            Tipkaj(Pomoc.Polje(f, "txtTempProjekt"), "-1,5-")
+            Tipkaj(Pomoc.Polje(f, "txtLatitude"), "47")
+            vneseno = Pomoc.Polje(f, "txtTempPrim").MyText & " " & Pomoc.Polje(f, "txtTempProjekt").MyText
+            Pomoc.Klikni(f, "btnOK_Click")
+            Tipkaj(Pomoc.Polje(f, "txtKraj"), "Trieste")
+            Pomoc.Klikni(f, "btnOK_Click")
+        End Sub)
 
         Assert.Equal("215 -1" & sep & "5", vneseno)
         Assert.Contains("City is mandatory field", Pomoc.Sporocila.Single())
-        Assert.Equal("Italy/Trieste", ProjektiTest.K(v, "txtLokacija").MyText)
+        Assert.Equal("Italy/Trieste", Pomoc.Polje(v, "txtLokacija").MyText)
         Assert.Equal("215 -1.5 45", Baza.Vrednost("SELECT TempPrimankljaj || ' ' || ProjTemp || ' ' || ZemSirina FROM Koordinate WHERE Kraj = 'Trieste'"))
     End Sub
 

@@ -2,16 +2,12 @@ Imports K = BravoLor.Tests.KonstrukcijeTest
 
 ''' <summary>Issue 6: a layer's material by kind, group and material; the user's own groups and materials; the catalogue read-only.</summary>
 Public Class MaterialiTest
-    Implements IDisposable
+    Inherits ZapiraOkna
 
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Pomoc.ZapriOkna()
-    End Sub
-
-    Private Shared Sub Izberi(ByVal v As cKonstrukcija, ByVal vrsta As String, ByVal skupina As String, ByVal material As String)
-        Pomoc.Klikni(v, "pickSkupinaMat_Click") : K.Izberi(Of pickVrstaMat)(vrsta)
-        Pomoc.Klikni(v, "pickMatVSkupini_Click") : K.Izberi(Of pickSkupinaMat)(skupina)
-        Pomoc.Klikni(v, "pickMaterial_Click") : K.Izberi(Of pickMat)(material)
+    Private Shared Sub IzberiMaterial(ByVal v As cKonstrukcija, ByVal vrsta As String, ByVal skupina As String, ByVal material As String)
+        Pomoc.Klikni(v, "pickSkupinaMat_Click") : Pomoc.Izberi(vrsta)
+        Pomoc.Klikni(v, "pickMatVSkupini_Click") : Pomoc.Izberi(skupina)
+        Pomoc.Klikni(v, "pickMaterial_Click") : Pomoc.Izberi(material)
     End Sub
 
     <Fact>
@@ -19,10 +15,10 @@ Public Class MaterialiTest
         Dim o As Osnovni = Nothing
         Dim v As cKonstrukcija = K.OdpriKonstrukcije(o)
         Pomoc.Klikni(v, "nmuNova_Click")
-        Izberi(v, "Building materials", "Thermal insulation", "Stone wool board")
+        IzberiMaterial(v, "Building materials", "Thermal insulation", "Stone wool board")
         Assert.Equal("Stone wool board 15", v.txtMaterial.MyText & " " & v.txtDebelina.MyText)
         Assert.Equal(0.036, v.cInputSloj("lamb"))
-        K.VDialogu(Of frmMaterial)(Sub() Pomoc.Klikni(v, "lblMaterial_Click"), Sub(f)
+        Pomoc.VDialogu(Of frmMaterial)(Sub() Pomoc.Klikni(v, "lblMaterial_Click"), Sub(f)
             Assert.True(Not f.pnlVnos.Enabled AndAlso f.btnOK.Visible AndAlso Not f.btnPotrdi.Visible)
             Assert.Equal(0.036.ToString(), f.txtLamb.MyText)
             f.btnOK.PerformClick()
@@ -30,7 +26,7 @@ Public Class MaterialiTest
         Assert.Equal("15", v.txtDebelina.MyText)
 
         ' Another kind drops the group and the material chosen under the old one.
-        Pomoc.Klikni(v, "pickSkupinaMat_Click") : K.Izberi(Of pickVrstaMat)("My materials")
+        Pomoc.Klikni(v, "pickSkupinaMat_Click") : Pomoc.Izberi("My materials")
         Assert.Equal("", v.txtMatVSkupini.MyText & v.txtMaterial.MyText)
         Assert.Equal(-1, v.cInputSloj("idMaterial"))
     End Sub
@@ -40,9 +36,9 @@ Public Class MaterialiTest
         Dim o As Osnovni = Nothing
         Dim v As cKonstrukcija = K.OdpriKonstrukcije(o)
         Pomoc.Klikni(v, "nmuNova_Click")
-        Pomoc.Klikni(v, "pickSkupinaMat_Click") : K.Izberi(Of pickVrstaMat)("My materials")
+        Pomoc.Klikni(v, "pickSkupinaMat_Click") : Pomoc.Izberi("My materials")
         Pomoc.Klikni(v, "pickMatVSkupini_Click")
-        K.VDialogu(Of frmSkupinaMat)(Sub() K.Izberi(Of pickSkupinaMat)("<Add group>"), Sub(f)
+        Pomoc.VDialogu(Of frmSkupinaMat)(Sub() Pomoc.Izberi("<Add group>"), Sub(f)
             Pomoc.Klikni(f, "btnPotrdi_Click")
             f.txtNaziv.MyText = "Natural"
             Pomoc.Klikni(f, "btnPotrdi_Click")
@@ -52,7 +48,7 @@ Public Class MaterialiTest
         Assert.Equal(3L, Baza.Vrednost("SELECT idVrstaMat FROM SkupinaMaterialov WHERE idSkupinaMat = " & skupina))
 
         Pomoc.Klikni(v, "pickMaterial_Click")
-        K.VDialogu(Of frmMaterial)(Sub() K.Izberi(Of pickMat)("<Add material>"), Sub(f)
+        Pomoc.VDialogu(Of frmMaterial)(Sub() Pomoc.Izberi("<Add material>"), Sub(f)
             f.txtNaziv.MyText = "Cork"
             f.txtRo.MyText = "120"
             f.txtCp.MyText = "1800"
@@ -73,8 +69,8 @@ Public Class MaterialiTest
         ' After a restart it is in its group; edited, as wood, the layer takes the new λ; the group renamed.
         v = K.Ponovno(o)
         Pomoc.Klikni(v, "nmuNova_Click")
-        Izberi(v, "My materials", "Natural", "Cork")
-        K.VDialogu(Of frmMaterial)(Sub() Pomoc.Klikni(v, "lblMaterial_Click"), Sub(f)
+        IzberiMaterial(v, "My materials", "Natural", "Cork")
+        Pomoc.VDialogu(Of frmMaterial)(Sub() Pomoc.Klikni(v, "lblMaterial_Click"), Sub(f)
             Assert.True(f.pnlVnos.Enabled)
             Assert.Equal(0.045.ToString(), f.txtLamb.MyText)
             f.txtLamb.MyText = 0.04.ToString()
@@ -87,7 +83,7 @@ Public Class MaterialiTest
         Assert.Equal(5.0, m("mvl"))
         Assert.True(m("kontrolavl"))
         Assert.Equal(0.04, v.cInputSloj("lamb"))
-        K.VDialogu(Of frmSkupinaMat)(Sub() Pomoc.Klikni(v, "lblMatVSkupini_Click"), Sub(f)
+        Pomoc.VDialogu(Of frmSkupinaMat)(Sub() Pomoc.Klikni(v, "lblMatVSkupini_Click"), Sub(f)
             f.txtNaziv.MyText = "Natural materials"
             Pomoc.Klikni(f, "btnPotrdi_Click")
         End Sub)

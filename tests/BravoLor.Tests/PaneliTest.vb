@@ -1,49 +1,17 @@
 ''' <summary>Constructions from the makers' panels and the Qbiss Air window, through their wizards (modal forms).</summary>
 Public Class PaneliTest
-    Implements IDisposable
-
-    Private napaka As Exception
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        KonstrukcijeTlaTest.Zapri()
-    End Sub
-
-    ''' <summary>Acts on the wizard T once the next click has opened it (modally); a failure closes it.</summary>
-    Private Sub Pri(Of T As Form)(ByVal akcija As Action(Of T))
-        Dim ura As New Timer With {.Interval = 50}
-        AddHandler ura.Tick, Sub()
-                                 Dim f As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
-                                 If f Is Nothing OrElse Not f.Visible Then Return
-                                 ura.Stop()
-                                 Try
-                                     akcija(f)
-                                 Catch ex As Exception
-                                     napaka = ex : f.Close()
-                                 End Try
-                             End Sub
-        ura.Start()
-    End Sub
-
-    Private Sub Zazeni(ByVal lastnik As Object, ByVal handler As String)
-        Klikni(lastnik, handler)
-        If napaka IsNot Nothing Then Throw napaka
-    End Sub
+    Inherits ZapiraOkna
 
     ''' <summary>In a wizard: the pictured panel named naziv; in the panel wizard then another insulation and thickness (mm).</summary>
     Private Shared Sub IzberiPanel(ByVal w As Form, ByVal naziv As String, Optional ByVal izolacija As String = "", Optional ByVal debelina As String = "")
-        Dim gumbi = CType(Pomoc.Polje(w, "_pnlSelectImages"), Control).Controls.Cast(Of Control)()
+        Dim gumbi = CType(Pomoc.Polje(w, "pnlSelectImages"), Control).Controls.Cast(Of Control)()
         Assert.All(gumbi, Sub(c) Assert.NotNull(c.BackgroundImage))
         Klikni(w, "btns_Click", gumbi.First(Function(c) c.Text = naziv))
-        If izolacija <> "" Then Klikni(w, "pickIzolacija_Click") : KonstrukcijeTlaTest.Izberi(izolacija)
-        If debelina <> "" Then Klikni(w, "pickDebelina_Click") : KonstrukcijeTlaTest.Izberi(debelina)
+        If izolacija <> "" Then Klikni(w, "pickIzolacija_Click") : Pomoc.Izberi(izolacija)
+        If debelina <> "" Then Klikni(w, "pickDebelina_Click") : Pomoc.Izberi(debelina)
         If TypeOf w Is wizTPOkna Then CType(w, wizTPOkna).txtDelez.MyText = "60"
         Klikni(w, "btnNaprej_Click")
     End Sub
-
-    Private Shared Function Pogled(ByVal o As Osnovni, ByVal postavka As cLabel) As cKonstrukcija
-        Klikni(o, "lKonstrukcije_Click", postavka)
-        Return CType(o.pnlBody.Controls(0), cKonstrukcija)
-    End Function
 
     ''' <summary>Material:thickness of the saved layers of construction naziv, inner first.</summary>
     Private Shared Function Sloji(ByVal naziv As String) As String
@@ -53,46 +21,42 @@ Public Class PaneliTest
 
     <Fact>
     Public Sub QbissOneWallWithThickerInsulationIsMadeChangedAndSurvivesARestart()
-        Dim o As Osnovni = KonstrukcijeTlaTest.OdpriCono()
-        Dim v As cKonstrukcija = Pogled(o, o.lOZunanje)
-        Pri(Of wizTPKonstrukcija)(Sub(w) IzberiPanel(w, "Qbiss One - insulated facade element", "Mineral wool, dense", "200"))
-        Zazeni(v, "mnuQOne_Click")
+        Dim o As Osnovni = Pomoc.OdpriCono()
+        Dim v As cKonstrukcija = KonstrukcijeTest.Pogled(o, o.lOZunanje)
+        Pomoc.VDialogu(Of wizTPKonstrukcija)(Sub() Klikni(v, "mnuQOne_Click"), Sub(w) IzberiPanel(w, "Qbiss One - insulated facade element", "Mineral wool, dense", "200"))
         v.txtNaziv.MyText = "Qbiss" : v.txtPovrsina.MyText = "30" : v.txtSmer.MyText = "S"
         Klikni(v, "btnPotrdi_Click")
         Assert.Equal("9001:0.06 9011:19.88 9001:0.06", Sloji("Qbiss"))
         Assert.Equal(1 / (0.13 + 0.0006 / 50 * 2 + 0.1988 / 0.043 + 0.04), CDbl(Baza.Vrednost("SELECT Ucalc FROM Konstrukcija WHERE Naziv = 'Qbiss'")), 6)
 
-        o = KonstrukcijeTlaTest.Ponovno()
-        v = Pogled(o, o.lOZunanje)
+        o = Pomoc.Ponovno("House")
+        v = KonstrukcijeTest.Pogled(o, o.lOZunanje)
         v.gridKonstrukcije.Select(1, 1)
         Klikni(v, "btnUredi_Click")
         v.gridSloji.Select(2, 1)
-        Pri(Of wizTPKUpdate)(Sub(w)
-                                 Assert.Equal("200", w.txtDebelina.MyText)
-                                 Klikni(w, "pickDebelina_Click") : KonstrukcijeTlaTest.Izberi("250")
-                                 Klikni(w, "btnNaprej_Click")
-                             End Sub)
-        Zazeni(v, "btnPopraviSloj_Click")
+        Pomoc.VDialogu(Of wizTPKUpdate)(Sub() Klikni(v, "btnPopraviSloj_Click"), Sub(w)
+            Assert.Equal("200", w.txtDebelina.MyText)
+            Klikni(w, "pickDebelina_Click") : Pomoc.Izberi("250")
+            Klikni(w, "btnNaprej_Click")
+        End Sub)
         Klikni(v, "btnPotrdi_Click")
         Assert.Equal("9001:0.06 9011:24.88 9001:0.06", Sloji("Qbiss"))
     End Sub
 
     <Fact>
     Public Sub TrimotermRoofIsMadeAndAPanelIsAddedToAWallBeingEdited()
-        Dim o As Osnovni = KonstrukcijeTlaTest.OdpriCono()
-        Dim v As cKonstrukcija = Pogled(o, o.lOStrehe)
-        Pri(Of wizTPKonstrukcija)(Sub(w) IzberiPanel(w, "Trimoterm FTV - roof panel"))
-        Zazeni(v, "mnuTTerm_Click")
+        Dim o As Osnovni = Pomoc.OdpriCono()
+        Dim v As cKonstrukcija = KonstrukcijeTest.Pogled(o, o.lOStrehe)
+        Pomoc.VDialogu(Of wizTPKonstrukcija)(Sub() Klikni(v, "mnuTTerm_Click"), Sub(w) IzberiPanel(w, "Trimoterm FTV - roof panel"))
         v.txtNaziv.MyText = "Roof" : v.txtPovrsina.MyText = "100"
         Klikni(v, "btnPotrdi_Click")
-        v = Pogled(o, o.lOZunanje)
+        v = KonstrukcijeTest.Pogled(o, o.lOZunanje)
         Klikni(v, "nmuNova_Click")
         v.txtNaziv.MyText = "Wall" : v.txtPovrsina.MyText = "20" : v.txtSmer.MyText = "N"
-        Pri(Of wizTPKonstrukcija)(Sub(w) IzberiPanel(w, "Trimoterm SNV - wall panel, hidden fixing"))
-        Zazeni(v, "cmiTT_Click")
+        Pomoc.VDialogu(Of wizTPKonstrukcija)(Sub() Klikni(v, "cmiTT_Click"), Sub(w) IzberiPanel(w, "Trimoterm SNV - wall panel, hidden fixing"))
         Klikni(v, "btnPotrdi_Click")
 
-        KonstrukcijeTlaTest.Ponovno()
+        Pomoc.Ponovno("House")
         Assert.Equal("9002:0.05 9013:14.89 9002:0.06", Sloji("Roof"))
         Assert.Equal(701, CInt(Baza.Vrednost("SELECT idTP FROM Konstrukcija WHERE Naziv = 'Roof'")))
         Assert.Equal("9002:0.05 9012:11.89 9002:0.06", Sloji("Wall"))
@@ -100,15 +64,14 @@ Public Class PaneliTest
 
     <Fact>
     Public Sub QbissAirWindowIsAddedInTheWindowsViewWithItsU()
-        Dim o As Osnovni = KonstrukcijeTlaTest.OdpriCono()
-        Dim v As cKonstrukcija = Pogled(o, o.lOZunanje)
-        Pri(Of wizTPOkna)(Sub(w) IzberiPanel(w, "Qbiss Air window element 1.00 x 1.00 m"))
-        Zazeni(v, "mnuQAir_Click")
+        Dim o As Osnovni = Pomoc.OdpriCono()
+        Dim v As cKonstrukcija = KonstrukcijeTest.Pogled(o, o.lOZunanje)
+        Pomoc.VDialogu(Of wizTPOkna)(Sub() Klikni(v, "mnuQAir_Click"), Sub(w) IzberiPanel(w, "Qbiss Air window element 1.00 x 1.00 m"))
         Dim okna As cOkno = CType(o.pnlBody.Controls(0), cOkno)
         Klikni(okna, "btnPotrdi_Click")
 
         Dim u As Double = (2.0 + 0.956 * 0.13089 + 0.87 * 0.0368) / (1.02 * 1.02)
-        o = KonstrukcijeTlaTest.Ponovno()
+        o = Pomoc.Ponovno("House")
         Klikni(o, "lOOknaVrata_Click")
         okna = CType(o.pnlBody.Controls(0), cOkno)
         Assert.Equal(1, okna.gridOkna.Rows.Count)

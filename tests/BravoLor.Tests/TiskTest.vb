@@ -1,48 +1,21 @@
-Imports System.Reflection
 Imports System.Text.RegularExpressions
 
 ''' <summary>The report (frmPrintElaborat) and the other print forms, reached from their views.</summary>
 Public Class TiskTest
 
-    ''' <summary>Runs akcija while a timer hands each open form to odziv, until it answers one (True).</summary>
-    Private Shared Sub Odgovori(ByVal odziv As Func(Of Form, Boolean), ByVal akcija As Action)
-        Dim t As New Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                   If odziv(f) Then t.Stop()
-                               Next
-                           End Sub
-        t.Start()
-        akcija()
-        t.Stop()
-    End Sub
-
+    ''' <summary>Presses the toolbar button with that tag.</summary>
     Private Shared Sub Klik(ByVal f As Form, ByVal tag As String)
         Dim bar As ToolBar = f.Controls.OfType(Of ToolBar)().First()
-        f.GetType().GetMethod("tbarPobude_ButtonClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f,
-            {bar, New ToolBarButtonClickEventArgs(bar.Buttons.Cast(Of ToolBarButton).First(Function(b) CStr(b.Tag) = tag))})
-    End Sub
-
-    ''' <summary>Export (button 3) through the save dialog into pot as file type tip (0 PDF, 1 Word).</summary>
-    Private Shared Sub Izvozi(ByVal f As Form, ByVal pot As String, ByVal tip As Integer)
-        Odgovori(Function(d)
-                     If d.Text <> "Save As" Then Return False
-                     Dim cb = d.Controls.OfType(Of ComboBox)().ToList()
-                     cb.First(Function(c) c.Items.Count = 2).SelectedIndex = tip
-                     cb.First(Function(c) c.Items.Count <> 2).Text = pot
-                     d.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save").PerformClick()
-                     Return True
-                 End Function, Sub() Klik(f, "3"))
+        Pomoc.Klikni(f, "tbarPobude_ButtonClick", bar, New ToolBarButtonClickEventArgs(bar.Buttons.Cast(Of ToolBarButton).First(Function(b) CStr(b.Tag) = tag)))
     End Sub
 
     ''' <summary>The number of pages the print preview (button 1) shows.</summary>
     Private Shared Function Predogled(ByVal f As Form) As Integer
         Dim strani As Integer = 0
-        Odgovori(Function(d)
-                     strani = d.Controls.OfType(Of PictureBox)().Count()
-                     If strani > 0 Then d.Close()
-                     Return strani > 0
-                 End Function, Sub() Klik(f, "1"))
+        Pomoc.VDialogu(Of Form)(Sub() Klik(f, "1"), Sub(d)
+            strani = d.Controls.OfType(Of PictureBox)().Count()
+            d.Close()
+        End Sub, Function(d) d.Controls.OfType(Of PictureBox)().Any())
         Return strani
     End Function
 
@@ -66,15 +39,12 @@ Public Class TiskTest
         ' A boiler and mechanical ventilation (no view enters systems; an imported project brings them).
         Baza.Vrednost("INSERT INTO SistemOgrevanje (Naziv, idProjekt) VALUES ('Gas boiler', " & skupni.izbraniProjekt.Id & ")")
         Baza.Vrednost("INSERT INTO SistemPrezrac (Naziv, idTip, idProjekt) VALUES ('AHU', 3, " & skupni.izbraniProjekt.Id & ")")
-        Pomoc.Klikni(o, "lIzkaz_Click")
-        Dim v As cIzkazStavbe = Pomoc.Polje(o, "izkaz")
+        Dim v As cIzkazStavbe = IzkazTest.Izkaz(o)
         Dim el As frmPrintElaborat = Odpri(Of frmPrintElaborat)(v, "btnElaborat_Click")
-        Odgovori(Function(f)
-                     If TypeOf f IsNot frmKrajPrint Then Return False
-                     CType(f, frmKrajPrint).Kraj = "Maribor" : CType(f, frmKrajPrint).Datum = "01.04.2024"
-                     f.DialogResult = DialogResult.OK
-                     Return True
-                 End Function, Sub() Klik(el, "8"))
+        Pomoc.VDialogu(Of frmKrajPrint)(Sub() Klik(el, "8"), Sub(f)
+            f.Kraj = "Maribor" : f.Datum = "01.04.2024"
+            f.DialogResult = DialogResult.OK
+        End Sub)
 
         Dim u As Double = Baza.Vrednost("SELECT Ucalc FROM Konstrukcija WHERE Naziv = 'Outer wall'")
         Dim vsebina() As String = {"Villa Test", "Zone: Living area (111 Single-dwelling building)", "Lime plaster" & vbLf & "2" & vbLf & "0.8",
@@ -86,8 +56,8 @@ Public Class TiskTest
         Next
 
         Dim pot As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))
-        Izvozi(el, pot & ".pdf", 0)
-        Izvozi(el, pot & ".doc", 1)
+        Pomoc.Datoteka(Sub() Klik(el, "3"), pot & ".pdf", 0)
+        Pomoc.Datoteka(Sub() Klik(el, "3"), pot & ".doc", 1)
         ' The text the PDF's pages draw: the strings of its Tj operators, unescaped.
         Dim pdf As String = String.Join(vbLf, Regex.Matches(IO.File.ReadAllText(pot & ".pdf", Text.Encoding.GetEncoding(1252)), "\((.*?)\) Tj").Cast(Of Match).Select(
             Function(m) Regex.Replace(m.Groups(1).Value, "\\([()\\])", "$1")))
@@ -102,16 +72,13 @@ Public Class TiskTest
     <Fact>
     Public Sub ReportPreviewFindAndEdit()
         Dim o As Osnovni = IzkazTest.NovaStavba()
-        Pomoc.Klikni(o, "lIzkaz_Click")
-        Dim el As frmPrintElaborat = Odpri(Of frmPrintElaborat)(Pomoc.Polje(o, "izkaz"), "btnElaborat_Click")
+        Dim el As frmPrintElaborat = Odpri(Of frmPrintElaborat)(IzkazTest.Izkaz(o), "btnElaborat_Click")
 
         Assert.InRange(Predogled(el), 10, 20)
-        Odgovori(Function(f)
-                     If f.Text <> "Find" Then Return False
-                     f.Controls.OfType(Of TextBox)().Single().Text = "Hollow clay block"
-                     f.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
-                     Return True
-                 End Function, Sub() Klik(el, "5"))
+        Pomoc.VDialogu(Of Form)(Sub() Klik(el, "5"), Sub(f)
+            f.Controls.OfType(Of TextBox)().Single().Text = "Hollow clay block"
+            f.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+        End Sub, Function(f) f.Text = "Find")
         Assert.Equal(el.txPrint.Text.IndexOf("Hollow clay block"), el.txPrint.Selection.Start)
         Klik(el, "6")
         Assert.Equal(TXTextControl.EditMode.ReadAndSelect, el.txPrint.EditMode)
@@ -121,8 +88,7 @@ Public Class TiskTest
     <Fact>
     Public Sub BuildingSheetSummaryReportAndCertificateShowTheirValues()
         Dim o As Osnovni = IzkazTest.NovaStavba()
-        Pomoc.Klikni(o, "lIzkaz_Click")
-        Dim v As cIzkazStavbe = Pomoc.Polje(o, "izkaz")
+        Dim v As cIzkazStavbe = IzkazTest.Izkaz(o)
         Pomoc.Klikni(o, "lAnaliza_Click")
 
         Dim st As frmPrintStavba = Odpri(Of frmPrintStavba)(Pomoc.Polje(o, "analiza"), "btnIzpis_Click")
@@ -143,8 +109,7 @@ Public Class TiskTest
     <Fact>
     Public Sub ConstructionAndCondensationSheetsPrintFromTheirViews()
         Dim o As Osnovni = IzkazTest.NovaStavba()
-        Pomoc.Klikni(o, "lOTlaTla_Click")
-        Dim kt As cKonstrukcijaTla = Pomoc.Polje(o, "konstrukcijeTla")
+        Dim kt As cKonstrukcijaTla = KonstrukcijeTlaTest.Pogled(o)
         kt.gridKonstrukcije.Select(1, 1)
         Dim ks As frmPrintKonstSingle = Odpri(Of frmPrintKonstSingle)(kt, "btnAnaliza_Click")
         Dim u As Double = Baza.Vrednost("SELECT Ucalc FROM KonstrukcijaTla WHERE Naziv = 'Slab on ground'")

@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>The program's start: start screen, update check, version check, main window.</summary>
 Public Class ZagonTest
 
@@ -9,10 +7,6 @@ Public Class ZagonTest
             Application.DoEvents()
             Threading.Thread.Sleep(20)
         End While
-    End Sub
-
-    Private Shared Sub Klikni(ByVal forma As Object, ByVal metoda As String)
-        forma.GetType().GetMethod(metoda, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(forma, {Nothing, EventArgs.Empty})
     End Sub
 
     <Fact>
@@ -25,7 +19,7 @@ Public Class ZagonTest
         Pocakaj(Function() zacetni.Panel1.Enabled)
         Assert.True(zacetni.checkFail)
 
-        Klikni(zacetni, "Panel1_Click")
+        Pomoc.Klikni(zacetni, "Panel1_Click")
 
         Assert.True(zacetni.IsDisposed)
         Dim osnovni As Osnovni = Application.OpenForms.OfType(Of Osnovni)().Single()
@@ -44,7 +38,7 @@ Public Class ZagonTest
         zacetni.Show()
         Pocakaj(Function() zacetni.Panel1.Enabled)
 
-        Klikni(zacetni, "Panel1_Click")
+        Pomoc.Klikni(zacetni, "Panel1_Click")
 
         Assert.Equal("1.0.0", Baza.Vrednost("SELECT DBversion FROM Verzija"))
         Application.OpenForms.OfType(Of Osnovni)().Single().Close()
