@@ -236,16 +236,7 @@ Public Class Cona
 #Region "Export and import"
     ''' <summary>Adds the zone's row and what belongs to it to the data set (tables by name, rows merged by id).</summary>
     Public Sub NewExport(ByVal eds As DataSet)
-        Dim cmd As New OleDbCommand("SELECT * FROM Cona WHERE idCona = ?", con)
-        cmd.Parameters.Add("idCona", OleDbType.Integer).Value = pId
-        Dim dt As New DataTable("Cona")
-        Try
-            dt.Load(cmd.ExecuteReader(), LoadOption.OverwriteChanges)
-        Catch ex As Exception
-            Throw New Exception("Get zone for export" & vbLf & ex.Message)
-        End Try
-        dt.PrimaryKey = New DataColumn() {dt.Columns("idCona")}
-        If eds.Tables.Contains("Cona") Then eds.Tables("Cona").Merge(dt) Else eds.Tables.Add(dt)
+        skupni.IzvoziVrstico(eds, "Cona", "idCona", pId)
 
         Dim kt As New KonstrukcijeTla(pProjekt, Me)
         kt.PridobiZaCono()

@@ -371,24 +371,7 @@ Public Class Konstrukcija
 #Region "export/import"
     ''' <summary>Adds the row to the table "Konstrukcija" of eds (merged by id), and its saved layers to "Sloj".</summary>
     Public Sub NewExport(ByVal eds As DataSet)
-        Dim cmd As New OleDbCommand("SELECT * FROM Konstrukcija WHERE idKonstrukcija = ?", skupni.con)
-        cmd.Parameters.Add("idKonstrukcija", OleDbType.Integer).Value = pId
-        Dim dt As New DataTable("Konstrukcija")
-        Dim dr As OleDbDataReader = Nothing
-        Try
-            dr = cmd.ExecuteReader()
-            dt.Load(dr, LoadOption.OverwriteChanges)
-            dt.PrimaryKey = New DataColumn() {dt.Columns("idKonstrukcija")}
-        Catch ex As Exception
-            Throw New Exception("Get construction for export" & ControlChars.Lf & ex.Message)
-        Finally
-            If dr IsNot Nothing Then dr.Close()
-        End Try
-        If eds.Tables.Contains("Konstrukcija") Then
-            eds.Tables("Konstrukcija").Merge(dt)
-        Else
-            eds.Tables.Add(dt)
-        End If
+        skupni.IzvoziVrstico(eds, "Konstrukcija", "idKonstrukcija", pId)
         For Each r As DataRow In pSloji.Rows
             Dim s As New Sloj(pId, r(0), 0)
             s.NewExport(eds)

@@ -161,24 +161,7 @@ Public Class Sloj
 #Region "export/import"
     ''' <summary>Adds this layer's row to the table "Sloj" of eds (merged by idSloj).</summary>
     Public Sub NewExport(ByVal eds As DataSet)
-        Dim cmd As New OleDbCommand("SELECT * FROM Sloj WHERE idSloj = ?", skupni.con)
-        cmd.Parameters.Add("idSloj", OleDbType.Integer).Value = pId
-        Dim dt As New DataTable("Sloj")
-        Dim dr As OleDbDataReader = Nothing
-        Try
-            dr = cmd.ExecuteReader()
-            dt.Load(dr, LoadOption.OverwriteChanges)
-            dt.PrimaryKey = New DataColumn() {dt.Columns("idSloj")}
-        Catch ex As Exception
-            Throw New Exception("Get layer for export" & ControlChars.Lf & ex.Message)
-        Finally
-            If dr IsNot Nothing Then dr.Close()
-        End Try
-        If eds.Tables.Contains("Sloj") Then
-            eds.Tables("Sloj").Merge(dt)
-        Else
-            eds.Tables.Add(dt)
-        End If
+        skupni.IzvoziVrstico(eds, "Sloj", "idSloj", pId)
     End Sub
 
     ''' <summary>Saves the exported row as a new layer of KonstrukcijaId with this object's idMode.</summary>
