@@ -14,7 +14,7 @@ Public Class AnalizaKonstOvoj
     Private Shared ReadOnly nUe() As Double = {0, 0.1, 0.5, 1, 3, 10}
     Private pProjekt As Projekt
     Private pCona As Cona
-    Private pEndRow As Integer
+    Private pEndRow As Integer   ' rows of envelope elements; -1 while they are being added
 
     ''' <summary>Columns 0-11 as the report prints them; 6 (kind) and 12 (Asol) serve the calculation.</summary>
     Public Sub New(ByVal projekt As Projekt, ByVal cona As Cona)
@@ -63,7 +63,7 @@ Public Class AnalizaKonstOvoj
 
     Public Sub Pridobi()
         Rows.Clear()
-        pEndRow = 0
+        pEndRow = -1
         Dim mejne As New List(Of KeyValuePair(Of DataRow, Integer))
         For Each vrsta As cKonstrukcija.eVrstaKonstrukcije In {cKonstrukcija.eVrstaKonstrukcije.Zunanje, cKonstrukcija.eVrstaKonstrukcije.Strehe, cKonstrukcija.eVrstaKonstrukcije.PredeleniZid}
             Dim l As New Konstrukcije(pProjekt, pCona, vrsta)
@@ -179,7 +179,7 @@ Public Class AnalizaKonstOvoj
 
     Private ReadOnly Property Elementi() As IEnumerable(Of DataRow)
         Get
-            Return Rows.Cast(Of DataRow).Take(If(pEndRow > 0, pEndRow, Rows.Count))
+            Return Rows.Cast(Of DataRow).Take(If(pEndRow >= 0, pEndRow, Rows.Count))
         End Get
     End Property
 

@@ -120,6 +120,14 @@ Public Class IzkazTest
     End Sub
 
     <Fact>
+    Public Sub ZoneWithoutConstructionsStillGetsItsSummary()
+        Dim v As cIzkazStavbe = Izkaz(Pomoc.OdpriCono())
+
+        Assert.Empty(Pomoc.Sporocila)
+        Assert.True(v.pnlVsebina.Visible)
+    End Sub
+
+    <Fact>
     Public Sub WallToAnUnheatedZoneCountsWithItsBAndBridgesAddPsiTimesLength()
         Dim o As Osnovni = NovaStavba()
         Dim p As Projekt = skupni.izbraniProjekt, ua0 As Double = UA()
