@@ -79,14 +79,6 @@ Public Class AnalizaCona
         End Get
     End Property
 
-    Public Sub PopraviQn(ByVal mesec As Integer, ByVal vrednost As Double)
-        Rows(5)(mesec + 1) = vrednost
-    End Sub
-
-    Public Sub sestejQn()
-        Rows(5)(13) = Enumerable.Range(0, 12).Sum(Function(m) Me(m))
-    End Sub
-
     Public Sub Pridobi()
         If pOvoj Is Nothing Then
             pOvoj = New AnalizaKonstOvoj(pProjekt, pCona)

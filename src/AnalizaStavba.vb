@@ -136,13 +136,6 @@ Public Class AnalizaStavba
         End Get
     End Property
 
-    ''' <summary>Transmission heat transfer coefficient H_T (W/K): b, ground and thermal bridges included.</summary>
-    Public ReadOnly Property Ht() As Double
-        Get
-            Return pHt
-        End Get
-    End Property
-
     ''' <summary>H'T = H_T / A (W/m²K).</summary>
     Public ReadOnly Property HtSpecificni() As Double
         Get

@@ -54,12 +54,6 @@ Public Class Konstrukcija
         End Set
     End Property
 
-    Public ReadOnly Property Projekt() As Projekt
-        Get
-            Return pProjekt
-        End Get
-    End Property
-
     Public ReadOnly Property Cona() As Cona
         Get
             Return pCona

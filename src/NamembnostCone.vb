@@ -13,10 +13,7 @@ Public Class NamembnostCone
         PrikazVConi = 1
     End Enum
 
-    Private pPrikaz As ePrikaz
-
     Public Sub New(ByVal prikaz As ePrikaz)
-        pPrikaz = prikaz
     End Sub
 
     Public Sub Pridobi()

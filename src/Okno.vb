@@ -23,12 +23,6 @@ Public Class Okno
         Pridobi()
     End Sub
 
-    Public ReadOnly Property Id() As Integer
-        Get
-            Return pId
-        End Get
-    End Property
-
     Default Public Property Item(ByVal ime As String) As Object
         Get
             Return pOkno(ime)
@@ -79,16 +73,6 @@ Public Class Okno
             cmd.ExecuteNonQuery()
         Catch ex As Exception
             Throw New Exception("Update window status" & vbLf & ex.Message)
-        End Try
-    End Sub
-
-    Public Sub Brisi()
-        Dim cmd As New OleDbCommand("DELETE FROM Okno WHERE idOkno = ?", con)
-        cmd.Parameters.Add("idOkno", OleDbType.Integer).Value = pId
-        Try
-            cmd.ExecuteNonQuery()
-        Catch ex As Exception
-            Throw New Exception("Delete window" & vbLf & ex.Message)
         End Try
     End Sub
 
