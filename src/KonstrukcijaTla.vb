@@ -577,7 +577,6 @@ Public Class KonstrukcijaTla
         End Select
 
         'izracun U koncan
-        If Double.IsNaN(U) OrElse Double.IsInfinity(U) Then U = 0
         pKonstrukcija.Item("Ucalc") = U
 
         'naredimo status
@@ -665,7 +664,7 @@ Public Class KonstrukcijaTla
 
         ' Pending layer changes in pTempSloji are not part of the export.
         For row As Integer = 0 To Sloji.Rows.Count - 1
-            Dim slojTla As New Sloj(pId, slojTip.Rows(row).Item(0), 1)
+            Dim slojTla As New Sloj(pId, slojTip.Rows(row).Item(0), 0)
             slojTla.NewExport(eds)
         Next
     End Sub

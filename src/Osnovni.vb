@@ -70,7 +70,13 @@ Public Class Osnovni
     End Sub
 
     Private Sub lIzkaz_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lIzkaz.Click
-        If izkaz Is Nothing Then izkaz = New cIzkazStavbe()
+        ' The view computes the selected project's summary when it is made.
+        Try
+            izkaz = New cIzkazStavbe()
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
+            Return
+        End Try
         PrikaziPogled(izkaz, lIzkaz)
         izkaz.NapolniIzkaz()
     End Sub

@@ -33,7 +33,7 @@ Public Class ZagonMetod
         Catch ex As Exception
             Throw New Exception("<Pridobi ZagonMetode>" & vbLf & ex.Message)
         Finally
-            If rdr IsNot Nothing Then rdr.Close()
+            rdr.Close()
         End Try
 
     End Sub

@@ -457,7 +457,7 @@ Partial Public Class cCona
     End Sub
 
     Private Sub btnBrisi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrisi.Click
-        If MsgBox("Zone will be deleted. Continue?", MsgBoxStyle.YesNo, "Zone deletion") = Microsoft.VisualBasic.MsgBoxResult.Yes Then
+        If MsgBox("Zone will be deleted. Continue?", MsgBoxStyle.YesNo, "Zone deletition") = Microsoft.VisualBasic.MsgBoxResult.Yes Then
             Try
                 ' The stored record is deleted first. On failure it returns before the grid row is
                 ' removed, so the list keeps matching storage.

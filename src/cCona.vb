@@ -525,7 +525,7 @@ Partial Public Class cCona
             ' Ventilation consistency is checked only after all required fields pass. A failure of
             ' either the all-year or the summer check gives the same message.
             If Not (KontrolaPrezracevanja()) OrElse Not (KontrolaPrezracevanjaPoleti()) Then
-                MsgBox("Please choose Mechanical with heat recovery", MsgBoxStyle.Exclamation, "Opozorilo")
+                MsgBox("Plese choose Mechanical with heat recovery", MsgBoxStyle.Exclamation, "Opozorilo")
                 POkonci = False
             End If
         End If

@@ -5,7 +5,7 @@ Public Class cIzkazStavbe
     Dim s As CellStyle
     Dim naslovOrange, naslovBlue, pisavaBlue, pisavaOrange As CellStyle
     Dim Meseci() As String = {"Jan", "Feb", "Mar", "Apr", "Maj", "Jun", "Jul", "Avg", "Sep", "Okt", "Nov", "Dec"}
-    Dim pIzkaz As IzkazStavbe
+    Dim pIzkaz As New IzkazStavbe
 
     Public Sub New()
 
@@ -24,15 +24,6 @@ Public Class cIzkazStavbe
         ' Creates the styles FormatirajSeznam applies, so it must run first.
         setFormat()
         skupni.NaslovnaVrstica(Me) = skupni.eNaslovTip.Projekt
-        ' Each fill computes the selected project anew; one the calculation cannot take gets its message.
-        Try
-            pIzkaz = New IzkazStavbe
-        Catch ex As Exception
-            pnlVsebina.Visible = False
-            MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
-            Exit Sub
-        End Try
-        pnlVsebina.Visible = True
         ' Each fill resets the output place to the project's Kraj and the output date to today, as
         ' dd.MM.yyyy.
         skupni.izbraniProjekt("IzpisKraj") = skupni.izbraniProjekt("Kraj")

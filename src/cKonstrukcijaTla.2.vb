@@ -321,7 +321,7 @@ Partial Public Class cKonstrukcijaTla
                     If cKonstrukcija("idTipKonstrukcije") = 10 Then
                         lblGlobinaIzolacije.Text = "Width of thermal insulation"
                     Else
-                        lblGlobinaIzolacije.Text = "Thermal insulation depth"
+                        lblGlobinaIzolacije.Text = "Thichness of thermal insulation"
                     End If
                     Exit Select
                 Case 18    'U1KS

@@ -165,7 +165,7 @@ Partial Public Class cKonstrukcijaTla
                 Dim ids As Integer = cKonstrukcija.Sloji.Rows.Find(gridSloji.Rows(gridSloji.RowSel)(0))(0)
                 cSloj = cKonstrukcija.PridobiSloj(ids)
                 If cSloj Is Nothing Then
-                    cSloj = New Sloj(cKonstrukcija.Id, ids, 1)
+                    cSloj = New Sloj(cKonstrukcija.Id, ids)
                 End If
                 ' Edits go to cInputSloj, not to cSloj. The selected layer changes only when
                 ' btnPopraviSloj copies the input back.

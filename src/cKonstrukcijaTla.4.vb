@@ -110,7 +110,7 @@ Partial Public Class cKonstrukcijaTla
         Dim cSloj2 As Sloj = cKonstrukcija.PridobiSloj(idsloj)
         ' A layer not yet held by the construction is created with status 0 so it can be
         ' registered too.
-        If cSloj2 Is Nothing Then cSloj2 = New Sloj(cKonstrukcija.Id, idsloj, 1)
+        If cSloj2 Is Nothing Then cSloj2 = New Sloj(cKonstrukcija.Id, idsloj, 0)
         cSloj.Item("Pozicija") = cSloj2.Item("Pozicija")
         cSloj.Status = 2
         cKonstrukcija.DodajSloj(cSloj)
@@ -140,7 +140,7 @@ Partial Public Class cKonstrukcijaTla
         Dim pozicija As Integer = cSloj.Item("Pozicija")
         idsloj = gridSloji.Rows(gridSloji.RowSel - 1).Item("idSloj")
         Dim cSloj2 As Sloj = cKonstrukcija.PridobiSloj(idsloj)
-        If cSloj2 Is Nothing Then cSloj2 = New Sloj(cKonstrukcija.Id, idsloj, 1)
+        If cSloj2 Is Nothing Then cSloj2 = New Sloj(cKonstrukcija.Id, idsloj, 0)
         cSloj.Item("Pozicija") = cSloj2.Item("Pozicija")
         cSloj.Status = 2
         cKonstrukcija.DodajSloj(cSloj)
@@ -229,7 +229,7 @@ Partial Public Class cKonstrukcijaTla
             Next
             For i As Integer = 0 To l.Count - 1
                 Dim s As Sloj = cKonstrukcija.PridobiSloj(l(i))
-                If s Is Nothing Then s = New Sloj(cKonstrukcija.Id, l(i), 1)
+                If s Is Nothing Then s = New Sloj(cKonstrukcija.Id, l(i), 0)
                 ' Layers with a negative id are removed from the construction. Layers with other
                 ' ids stay in it with status 3.
                 If s.Id < 0 Then

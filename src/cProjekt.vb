@@ -395,7 +395,7 @@ Public Class cProjekt
     End Sub
 
     Private Sub lblLokacija_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblLokacija.Click
-        If Not pEditMode OrElse m("idKoordinate") < 1000 Then
+        If Not pEditMode Then
             Return
         End If
 
@@ -641,8 +641,7 @@ Public Class cProjekt
             m.NewExport(dsm)
 
             With dsm.Tables("Projekt")
-                Dim tail As String = String.Format(" -Copy{0:d.M.yyyy H:mm}", Now)
-                .Rows(0).Item("Stavba") = Strings.Left(.Rows(0).Item("Stavba").ToString, 100 - tail.Length) & tail
+                .Rows(0).Item("Stavba") += String.Format(" -Copy{0:d.M.yyyy H:mm}", Now)
                 .Rows(0).Item("unid") = Guid.NewGuid
                 .Rows(0).Item("Datum") = Date.Today
             End With

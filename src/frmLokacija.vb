@@ -91,7 +91,6 @@ Public Class frmLokacija
             Catch ex As Exception
                 MsgBox(ex.Message)
                 Me.Close()
-                Return
             End Try
 
         End If

@@ -76,7 +76,7 @@ Public Class frmMaterial
                 pMaterial("mmvl") = 0
                 pMaterial("dr") = CDbl(txtdr.MyText)
                 pMaterial("dopkon") = cbKondenzacija.Checked
-                pMaterial("kontrolavl") = cbLes.Checked OrElse cbIzdelkiLes.Checked
+                pMaterial("kontrolavl") = cbLes.Checked
                 pMaterial.Shrani()
                 ' Id then holds the saved material's id, including for a new material.
                 pId = pMaterial.Id

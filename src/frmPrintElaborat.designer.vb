@@ -108,6 +108,7 @@ Partial Class frmPrintElaborat
         Me.btnDatum.Name = "btnDatum"
         Me.btnDatum.Tag = "8"
         Me.btnDatum.Text = "Location and date"
+        Me.btnDatum.Visible = False
         '
         'ImageList1
         '

@@ -86,7 +86,7 @@ Public Class frmPrintStavba
                         Case 1 'PDF
                             Me.txPrint.Save(sfd.FileName, TXTextControl.StreamType.AdobePDF)
                         Case 2 'MS Word
-                            Me.txPrint.Save(sfd.FileName, TXTextControl.StreamType.MSWord)
+                            Me.txPrint.Save(sfd.FileName, TXTextControl.StreamType.WordprocessingML)
 
                     End Select
                 End If

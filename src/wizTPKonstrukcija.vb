@@ -122,7 +122,6 @@ Public Class wizTPKonstrukcija
             ' The image path is resolved relative to the current working directory.
             objButton.BackgroundImage = Image.FromFile(CStr("." + tp.Rows(intCounter).Item("PotSlika")))
             objButton.BackgroundImageLayout = ImageLayout.Center
-            objButton.Text = CStr(tp.Rows(intCounter).Item("Naziv")) : objButton.TextAlign = ContentAlignment.BottomCenter
             AddHandler objButton.Click, AddressOf Me.btns_Click
             Me.pnlSelectImages.Controls.Add(objButton)
         Next

@@ -192,12 +192,6 @@ Namespace Global.C1.Win.C1FlexGrid
             End Get
         End Property
 
-        Public ReadOnly Property ColSel As Integer
-            Get
-                Return _colSel
-            End Get
-        End Property
-
         Public Sub SetCellStyle(row As Integer, col As Integer, style As CellStyle)
             Dim r = RowList(row)
             If r.CellStyles Is Nothing Then r.CellStyles = New Dictionary(Of Integer, CellStyle)

@@ -1,6 +1,6 @@
 ' Stand-in for wyDay AutomaticUpdater (wyDay.Controls): a WinForms control with only the members BravoLor uses.
 ' No update server can be had: ForceCheckForUpdate fetches the address given after -server= in
-' wyUpdateCommandline on a background thread and reports, on the UI thread, CheckingFailed (with the reason)
+' wyUpdateCommandline on a background thread and reports, on the UI thread, CheckingFailed
 ' or UpToDate. It never downloads or installs anything.
 
 Imports StepOn = wyDay.Controls.UpdateStepOn
@@ -24,8 +24,6 @@ Namespace Global.wyDay.Controls
 
     Public Class FailArgs
         Inherits EventArgs
-        Public Property ErrorTitle As String
-        Public Property ErrorMessage As String
     End Class
 
     Public Class SuccessArgs
@@ -127,8 +125,8 @@ Namespace Global.wyDay.Controls
                 Dim req As System.Net.WebRequest = System.Net.WebRequest.Create(url)
                 req.Timeout = 5000
                 req.GetResponse().Close()      ' an answer is enough: nothing is read or installed
-            Catch ex As Exception
-                fail = New FailArgs With {.ErrorTitle = "Checking for updates failed", .ErrorMessage = ex.Message}
+            Catch
+                fail = New FailArgs()
             End Try
             SyncLock lockObj
                 result = fail

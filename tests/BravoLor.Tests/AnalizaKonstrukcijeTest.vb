@@ -1,6 +1,6 @@
 Imports K = BravoLor.Tests.KonstrukcijeTest
 
-''' <summary>Issue 8: the condensation analysis of a construction (EN ISO 13788, monthly).</summary>
+''' <summary>The condensation analysis of a construction (EN ISO 13788, monthly).</summary>
 Public Class AnalizaKonstrukcijeTest
     Inherits ZapiraOkna
 

@@ -179,7 +179,7 @@ Public Class ConeTest
         Izracunaj(Of CalcPrezrac)("pickIzmenjava_Click", Sub(c) c.txtDan.MyText = "900")
         Pomoc.Klikni(v, "btnPotrdi_Click")
         Assert.Equal(3, Pomoc.Sporocila.Count)
-        Assert.All(Pomoc.Sporocila.Skip(1), Sub(s) Assert.Contains("Please choose Mechanical with heat recovery", s))
+        Assert.All(Pomoc.Sporocila.Skip(1), Sub(s) Assert.Contains("Plese choose Mechanical with heat recovery", s))
         Assert.Equal(0L, Baza.Vrednost("SELECT COUNT(*) FROM Cona WHERE Naziv = 'Hall'"))
 
         Pomoc.Klikni(v, "btnPreklici_Click")

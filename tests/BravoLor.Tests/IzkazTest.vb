@@ -111,11 +111,11 @@ Public Class IzkazTest
         Dim o As Osnovni = Pomoc.OdpriOsnovni()
         Pomoc.NovProjekt("Empty")
 
-        Dim v As cIzkazStavbe = Izkaz(o)
+        Pomoc.Klikni(o, "lIzkaz_Click")
+        Assert.IsType(Of cProjekt)(o.pnlBody.Controls(0))
         Pomoc.Klikni(o, "lAnaliza_Click")
 
         Assert.Equal(2, Pomoc.Sporocila.Where(Function(s) s.Contains("The project has no heated zone.")).Count())
-        Assert.False(v.pnlVsebina.Visible)
         Assert.False(CType(Pomoc.Polje(o, "analiza"), cAnalizaStavba).btnIzpis.Enabled)
     End Sub
 

@@ -1,4 +1,4 @@
-''' <summary>Issue 7: a heated zone's constructions: layers and U, save, restart, copies, library, entered U, print.</summary>
+''' <summary>A heated zone's constructions: layers and U, save, restart, copies, library, entered U, print.</summary>
 Public Class KonstrukcijeTest
     Inherits ZapiraOkna
 

@@ -1,6 +1,6 @@
 Imports K = BravoLor.Tests.KonstrukcijeTest
 
-''' <summary>Issue 6: a layer's material by kind, group and material; the user's own groups and materials; the catalogue read-only.</summary>
+''' <summary>A layer's material by kind, group and material; the user's own groups and materials; the catalogue read-only.</summary>
 Public Class MaterialiTest
     Inherits ZapiraOkna
 
@@ -60,7 +60,7 @@ Public Class MaterialiTest
             Pomoc.Klikni(f, "btnPotrdi_Click")
         End Sub)
         Assert.Contains("Name is a mandatory field", Pomoc.Sporocila(0))
-        Assert.Contains("Toplotna prevodnost je obvezno vnoso polje", Pomoc.Sporocila(1))
+        Assert.Contains("Naziv je obvezno vnoso polje", Pomoc.Sporocila(1))
         Dim id As Integer = Baza.Vrednost("SELECT idMaterial FROM Materiali WHERE ime = 'Cork'")
         Assert.True(id >= 10000)
         Assert.Equal(CLng(skupina), Baza.Vrednost("SELECT idSkupinaMat FROM MaterialVSkupini WHERE idMaterial = " & id))

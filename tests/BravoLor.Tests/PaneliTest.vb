@@ -6,7 +6,12 @@ Public Class PaneliTest
     Private Shared Sub IzberiPanel(ByVal w As Form, ByVal naziv As String, Optional ByVal izolacija As String = "", Optional ByVal debelina As String = "")
         Dim gumbi = CType(Pomoc.Polje(w, "pnlSelectImages"), Control).Controls.Cast(Of Control)()
         Assert.All(gumbi, Sub(c) Assert.NotNull(c.BackgroundImage))
-        Klikni(w, "btns_Click", gumbi.First(Function(c) c.Text = naziv))
+        ' A panel button carries its row's name in Tag (a DataRow for the windows).
+        Dim Ime = Function(c As Control) As Object
+                      Dim t As Object = c.Tag
+                      Return If(TypeOf t Is DataRow, t("Naziv"), t.Naziv)
+                  End Function
+        Klikni(w, "btns_Click", gumbi.First(Function(c) Ime(c) = naziv))
         If izolacija <> "" Then Klikni(w, "pickIzolacija_Click") : Pomoc.Izberi(izolacija)
         If debelina <> "" Then Klikni(w, "pickDebelina_Click") : Pomoc.Izberi(debelina)
         If TypeOf w Is wizTPOkna Then CType(w, wizTPOkna).txtDelez.MyText = "60"
