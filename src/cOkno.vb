@@ -57,6 +57,8 @@ Public Class cOkno
     Private Sub OmogociVnos(ByVal vnos As Boolean)
         pnlVnos.Enabled = vnos
         btnNov.Enabled = Not vnos
+        btnPotrdi.Enabled = vnos
+        btnPreklici.Enabled = vnos
         gridOkna.Enabled = Not vnos
         If Not vnos Then pOkno = Nothing
     End Sub

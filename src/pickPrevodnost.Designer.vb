@@ -30,7 +30,7 @@ Partial Class pickPrevodnost
         Me.Grid.AllowSorting = C1.Win.C1FlexGrid.AllowSortingEnum.None
         Me.Grid.AutoSearch = C1.Win.C1FlexGrid.AutoSearchEnum.FromTop
         Me.Grid.BorderStyle = C1.Win.C1FlexGrid.Util.BaseControls.BorderStyleEnum.FixedSingle
-        Me.Grid.ColumnInfo = "10,0,0,0,0,85,Columns:"
+        Me.Grid.ColumnInfo = "1,0,0,0,0,60,Columns:"
         Me.Grid.Dock = System.Windows.Forms.DockStyle.Fill
         Me.Grid.ExtendLastCol = True
         Me.Grid.FocusRect = C1.Win.C1FlexGrid.FocusRectEnum.None

@@ -4,8 +4,8 @@
 ~9,b,bc=DCE6F0 Building|~9,b,bc=DCE6F0 |~9,b,bc=DCE6F0 |~9,b,bc=DCE6F0 |~9,b,bc=DCE6F0 |~9,b,bc=DCE6F0 |~9,b,bc=DCE6F0 
 ~9,b Quantity|~9 |~9,b,r Heating|~9 |~9,b,r Cooling|~9 |~9,b,r Hot water
 ~9 |~9,b Symbol|~9,b,r kWh/a|~9,b Symbol|~9,b,r kWh/a|~9,b Symbol|~9,b,r kWh/a
-~9 Utilised gains / losses|~9 ηQgn|~9,r |~9 ηQht|~9,r |~9 |~9,r 
-~9 Heat transfer|~9 Qht|~9,r |~9 Qht|~9,r |~9 |~9,r 
+~9 Utilised gains / losses|~9 ηQgn|~9,r |~9 Qgn|~9,r |~9 |~9,r 
+~9 Heat transfer|~9 Qht|~9,r |~9 ηQht|~9,r |~9 |~9,r 
 ~9 Energy need|~9 QNH|~9,r |~9 QNC|~9,r |~9 QW|~9,r 
 #end
 

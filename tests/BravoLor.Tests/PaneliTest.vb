@@ -84,4 +84,21 @@ Public Class PaneliTest
         Assert.Equal(0.6, CDbl(Baza.Vrednost("SELECT DelezZasteklitve FROM Okno WHERE idTP = 501")), 6)
     End Sub
 
+    <Fact>
+    Public Sub WindowsViewOkAndCancelCloseWithTheInput()
+        Dim o As Osnovni = Pomoc.OdpriCono()
+        Klikni(o, "lOOknaVrata_Click")
+        Dim v As cOkno = CType(o.pnlBody.Controls(0), cOkno)
+        v.btnNov.PerformClick()
+        v.txtPovrsina.MyText = "2" : v.txtU.MyText = 1.1.ToString()
+        v.btnPotrdi.PerformClick()
+        v.btnPotrdi.PerformClick()
+        v.btnNov.PerformClick()
+        v.btnPreklici.PerformClick()
+        v.btnPotrdi.PerformClick()
+
+        Assert.Equal(1, v.gridOkna.Rows.Count)
+        Assert.Equal(1L, Baza.Vrednost("SELECT count(*) FROM Okno"))
+    End Sub
+
 End Class

@@ -54,6 +54,11 @@ Public Class TiskTest
         For Each s As String In vsebina
             Assert.Contains(s, Besedilo(el))
         Next
+        ' The energy balance's labels fit its numbers: heating Qht − ηQgn = QNH, cooling Qgn − ηQht = QNC.
+        Dim b As Match = Regex.Match(Besedilo(el), "ηQgn\n(\d+)\nQgn\n(\d+)\s+Heat transfer\nQht\n(\d+)\nηQht\n(\d+)\s+Energy need\nQNH\n(\d+)\nQNC\n(\d+)")
+        Dim n = Function(i As Integer) CInt(b.Groups(i).Value)
+        Assert.InRange(n(3) - n(1) - n(5), -1, 1)
+        Assert.InRange(n(2) - n(4) - n(6), -1, 1)
 
         Dim pot As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))
         Pomoc.Datoteka(Sub() Klik(el, "3"), pot & ".pdf", 0)
