@@ -149,12 +149,16 @@ Public Class CalcViriP
     End Sub
 
     Private Sub txtMocNaprav_ValueChanged(ByVal sender As BravoLor.cTextBox) Handles txtMocNaprav.ValueChanged
-        pNaprave = txtMocNaprav.MyText
-        txtDanViri_izracunaj()
+        If Not txtMocNaprav.MyText Is Nothing AndAlso txtMocNaprav.MyText.Length > 0 Then
+            pNaprave = txtMocNaprav.MyText
+            txtDanViri_izracunaj()
+        End If
     End Sub
 
     Private Sub txtStLjudi_ValueChanged(ByVal sender As BravoLor.cTextBox) Handles txtStLjudi.ValueChanged
-        pStLjudi = txtStLjudi.MyText
-        txtDanViri_izracunaj()
+        If Not txtStLjudi.MyText Is Nothing AndAlso txtStLjudi.MyText.Length > 0 Then
+            pStLjudi = txtStLjudi.MyText
+            txtDanViri_izracunaj()
+        End If
     End Sub
 End Class
