@@ -49,7 +49,7 @@ Public Class Drzave
         Catch ex As Exception
             Throw New Exception("Get countries" + vbLf + ex.Message)
         Finally
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
         End Try
     End Sub
 End Class
