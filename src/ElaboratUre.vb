@@ -191,6 +191,7 @@ Public Class ElaboratUre
     Public Sub PridobiCone()
         pListAnalizaCona = New List(Of AnalizaCona)
         pListAnalizaConaP = New List(Of AnalizaCona)
+        pListCone.Clear()
 
         Dim lListCone As New cone(pProjekt)
         Dim Cona As Cona
