@@ -114,7 +114,7 @@ Public Class Konstrukcije
             ' The new exception carries only the message text of the original error.
             Throw New Exception("Get construction" & vbLf & ex.Message)
         Finally
-            konstrukcije.Close()
+            If konstrukcije IsNot Nothing Then konstrukcije.Close()
         End Try
 
     End Sub
@@ -169,7 +169,7 @@ Public Class Konstrukcije
         Catch ex As Exception
             Throw New Exception("Get construction " & vbLf & ex.Message)
         Finally
-            konstrukcije.Close()
+            If konstrukcije IsNot Nothing Then konstrukcije.Close()
         End Try
 
     End Sub
@@ -213,7 +213,7 @@ Public Class Konstrukcije
         Catch ex As Exception
             Throw New Exception("Get construction" & vbLf & ex.Message)
         Finally
-            konstrukcije.Close()
+            If konstrukcije IsNot Nothing Then konstrukcije.Close()
         End Try
 
     End Sub
