@@ -62,7 +62,7 @@ Public Class KonstrukcijePick
         Catch ex As Exception
             Throw New Exception("Get construction for selection" & vbLf & ex.Message)
         Finally
-            konstrukcije.Close()
+            If konstrukcije IsNot Nothing Then konstrukcije.Close()
         End Try
 
     End Sub
@@ -104,7 +104,7 @@ Public Class KonstrukcijePick
         Catch ex As Exception
             Throw New Exception("Get construction for selection" & vbLf & ex.Message)
         Finally
-            konstrukcije.Close()
+            If konstrukcije IsNot Nothing Then konstrukcije.Close()
         End Try
 
     End Sub
