@@ -106,7 +106,7 @@ Public Class KonstrukcijeTla
             ' The new exception carries only the message text of the original error.
             Throw New Exception("Get ground construction" & vbLf & ex.Message)
         Finally
-            konstrukcije.Close()
+            If konstrukcije IsNot Nothing Then konstrukcije.Close()
         End Try
 
     End Sub
@@ -149,7 +149,7 @@ Public Class KonstrukcijeTla
         Catch ex As Exception
             Throw New Exception("Get ground construction" & vbLf & ex.Message)
         Finally
-            konstrukcije.Close()
+            If konstrukcije IsNot Nothing Then konstrukcije.Close()
         End Try
 
     End Sub
