@@ -68,7 +68,7 @@ Public Class Lokacije
         Catch ex As Exception
             Throw New Exception("Get locations" & vbLf & ex.Message)
         Finally
-            reader.Close()
+            If reader IsNot Nothing Then reader.Close()
         End Try
     End Sub
 
@@ -109,7 +109,7 @@ Public Class Lokacije
             Throw New Exception("<Get Koordinate po unid>" & vbLf & ex.Message)
 
         Finally
-            reader.Close()
+            If reader IsNot Nothing Then reader.Close()
         End Try
     End Function
 
