@@ -87,7 +87,7 @@ Public Class Materiali
         Catch ex As Exception
             Throw New Exception("Get material" & vbLf & ex.Message)
         Finally
-            reader.Close()
+            If reader IsNot Nothing Then reader.Close()
         End Try
 
     End Sub
@@ -138,7 +138,7 @@ Public Class Materiali
         Catch ex As Exception
             Throw New Exception("Get material" & vbLf & ex.Message)
         Finally
-            reader.Close()
+            If reader IsNot Nothing Then reader.Close()
         End Try
 
     End Sub
@@ -169,31 +169,31 @@ Public Class Materiali
         par5.Value = mat("ime")
 
         'ro
-        par10 = cmd.Parameters.Add("ro", OleDb.OleDbType.Integer)
+        par10 = cmd.Parameters.Add("ro", OleDb.OleDbType.Double)
         par10.Value = mat("ro")
 
         'cp
-        par = cmd.Parameters.Add("cp", OleDb.OleDbType.Integer)
+        par = cmd.Parameters.Add("cp", OleDb.OleDbType.Double)
         par.Value = mat("cp")
 
         'lamb
-        par6 = cmd.Parameters.Add("lamb", OleDb.OleDbType.Integer)
+        par6 = cmd.Parameters.Add("lamb", OleDb.OleDbType.Double)
         par6.Value = mat("lamb")
 
         'mi
-        par7 = cmd.Parameters.Add("mi", OleDb.OleDbType.Integer)
+        par7 = cmd.Parameters.Add("mi", OleDb.OleDbType.Double)
         par7.Value = mat("mi")
 
         'Mvl
-        par9 = cmd.Parameters.Add("mvl", OleDb.OleDbType.Integer)
+        par9 = cmd.Parameters.Add("mvl", OleDb.OleDbType.Double)
         par9.Value = mat("mvl")
 
         'Mmvl
-        par8 = cmd.Parameters.Add("mmvl", OleDb.OleDbType.Integer)
+        par8 = cmd.Parameters.Add("mmvl", OleDb.OleDbType.Double)
         par8.Value = mat("mmvl")
 
         'dr
-        par3 = cmd.Parameters.Add("dr", OleDb.OleDbType.Integer)
+        par3 = cmd.Parameters.Add("dr", OleDb.OleDbType.Double)
         par3.Value = mat("dr")
 
         par2 = cmd.Parameters.Add("dopkon", OleDb.OleDbType.Boolean)
@@ -220,7 +220,7 @@ Public Class Materiali
         Catch ex As Exception
             Throw New Exception("Get material by properties" & vbLf & ex.Message)
         Finally
-            reader.Close()
+            If reader IsNot Nothing Then reader.Close()
         End Try
 
     End Function
@@ -264,7 +264,7 @@ Public Class Materiali
         Catch ex As Exception
             Throw New Exception("Get material by properties" & vbLf & ex.Message)
         Finally
-            reader.Close()
+            If reader IsNot Nothing Then reader.Close()
         End Try
 
     End Function
