@@ -183,7 +183,7 @@ Public Class ToplotniMost
         Catch ex As Exception
             Throw New System.Exception("Get thermal bridge for export" & vbLf & ex.Message)
         Finally
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
         End Try
     End Function
     Public Sub NewExport(ByVal eds As DataSet)
@@ -272,7 +272,7 @@ Public Class ToplotniMost
         Catch ex As Exception
             Throw New System.Exception("Get thermal bridge" & vbLf & ex.Message)
         Finally
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
         End Try
 
     End Sub
@@ -525,7 +525,7 @@ Public Class ToplotniMostovi : Inherits DataTable
         Catch ex As Exception
             Throw New System.Exception("Get thermal bridge " & vbLf & ex.Message)
         Finally
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
         End Try
     End Sub
     '############################################################################  
