@@ -66,7 +66,7 @@ Public Class SistemiHlajenja
             ' line.
             Throw New Exception("Get cooling system" & vbLf & ex.Message)
         Finally
-            rdr.Close()
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 End Class
