@@ -61,7 +61,7 @@ Public Class SistemiMoj
             ' Failures are rethrown with "Get my system" and the inner message on the next line.
             Throw New Exception("Get my system" & vbLf & ex.Message)
         Finally
-            rdr.Close()
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 End Class
