@@ -60,7 +60,7 @@ Public Class SistemiOVE
             ' Failures are rethrown with "Get OVE system" and the inner message on the next line.
             Throw New Exception("Get OVE system" & vbLf & ex.Message)
         Finally
-            rdr.Close()
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 End Class
