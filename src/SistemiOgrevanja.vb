@@ -64,7 +64,7 @@ Public Class SistemiOgrevanja
             ' line.
             Throw New Exception("Get heating system" & vbLf & ex.Message)
         Finally
-            rdr.Close()
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
