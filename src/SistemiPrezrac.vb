@@ -66,7 +66,7 @@ Public Class SistemiPrezrac
         Catch ex As Exception
             Throw New Exception("Get ventilation system" & vbLf & ex.Message)
         Finally
-            rdr.Close()
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 End Class
