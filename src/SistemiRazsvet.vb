@@ -83,7 +83,7 @@ Public Class SistemiRazsvet
         Catch ex As Exception
             Throw New Exception("Get lighting system" & vbLf & ex.Message)
         Finally
-            rdr.Close()
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
@@ -100,12 +100,12 @@ Public Class SistemiRazsvet
         prm = cmd.Parameters.Add("idProjekt", OleDbType.Integer)
         prm.Value = pProjekt.Id
         Me.Rows.Clear()
+        pNetoPovrsinaVseh = 0.0
         Try
             rdr = cmd.ExecuteReader
             If rdr.HasRows Then
                 rdr.Read()
-                ' SUM gives NULL when no zone matches. The field then keeps its current value,
-                ' which is 0 on the first call.
+                ' SUM gives NULL when no zone matches. The field then stays at 0.
                 If Not rdr.GetValue(0) Is Nothing AndAlso rdr.GetValue(0) IsNot DBNull.Value Then
                     pNetoPovrsinaVseh = rdr.GetValue(0)
                 End If
@@ -113,7 +113,7 @@ Public Class SistemiRazsvet
         Catch ex As Exception
             Throw New Exception("Get all surface" & vbLf & ex.Message)
         Finally
-            rdr.Close()
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
