@@ -63,7 +63,7 @@ Public Class SistemiTV
             ' line.
             Throw New Exception("Get hot water system" & vbLf & ex.Message)
         Finally
-            rdr.Close()
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
     ''' <summary>
