@@ -33,7 +33,7 @@ Public Class ZagonMetod
         Catch ex As Exception
             Throw New Exception("<Pridobi ZagonMetode>" & vbLf & ex.Message)
         Finally
-            rdr.Close()
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
