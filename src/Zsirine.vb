@@ -52,7 +52,7 @@ Public Class Zsirine
         Catch ex As Exception
             Throw New Exception("Get lattitude" & vbLf & ex.Message)
         Finally
-            rdr.Close()
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
