@@ -167,7 +167,7 @@ Public Class ZunanjiOvoj
         Catch ex As Exception
             Throw New Exception("Get outer shell for export" & vbLf & ex.Message)
         Finally
-            rdr.Close()
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Function
@@ -208,6 +208,7 @@ Public Class ZunanjiOvoj
         ' to them, not to ids in the dataset.
         VstaviPodatke()
         pId = PridobiIdent()
+        pNov = False
     End Sub
 
 #End Region
@@ -259,7 +260,7 @@ Public Class ZunanjiOvoj
         Catch ex As Exception
             Throw New Exception("Get outer shell" & vbLf & ex.Message)
         Finally
-            rdr.Close()
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
         Return res
