@@ -262,10 +262,13 @@ Partial Public Class cKonstrukcija
                 ' Column 0 of the grid row holds the key, hidden by
                 ' formatiranjeSeznamaKonstrukcij. It is looked up in konstrukcije, and column 0 of
                 ' the found row is passed as the id. If the lookup or load throws, the message is
-                ' shown and k stays Nothing.
+                ' shown, k stays Nothing and the selection is cleared as after a delete.
                 k = New Konstrukcija(skupni.izbraniProjekt, skupni.izbranaCona, CInt(konstrukcije.Rows.Find(gridKonstrukcije.Rows(gridKonstrukcije.RowSel).Item(0))(0)))
             Catch ex As Exception
                 MsgBox(ex.Message)
+                gridKonstrukcije.Select(-1, 1, True)
+                SkrijPrikaziVsebino()
+                Return
             End Try
             PolniPodatkeOKonstrukciji()
             SkrijPrikaziTempVlaznost()
