@@ -333,62 +333,63 @@ Partial Public Class cKonstrukcija
             Case DorvinoPaneli.eVrstaPanelov.OknaDorvino, _
             DorvinoPaneli.eVrstaPanelov.VrataDorvino, _
             DorvinoPaneli.eVrstaPanelov.PanelDorvino
-                Dim wT As New wizTPKUpdate
-                wT.tip = tip
-                wT.selectedType = k("idTP")
-                If Not wT.Init Then Exit Sub
+                Using wT As New wizTPKUpdate
+                    wT.tip = tip
+                    wT.selectedType = k("idTP")
+                    If Not wT.Init Then Exit Sub
 
-                ' Both loops must walk the same rows, so the start row is kept in slojStarta. A
-                ' row belongs to the panel while column 15 is above 1.
-                Dim i As Integer = k.Sloji.DorvinoPanelSloj
-                Dim slojStarta As Integer = i
-                Do Until i >= k.Sloji.DefaultView.Count OrElse k.Sloji.DefaultView.Item(i)(15) <= 1
-                    Dim s As Sloj = k.PridobiSloj(k.Sloji.DefaultView.Item(i)("idSloj"))
-                    If s Is Nothing Then s = New Sloj(k.Id, k.Sloji.DefaultView.Item(i)("idSloj"), 0)
-                    ' The current layers are fed to the wizard first so it starts from the
-                    ' existing panel make-up.
-                    wT.UpdateSloj(s("idSkupinaMat"), s("idMaterial"), s("Debelina"))
-                    i += 1
-                Loop
-
-                If wT.ShowDialog = Windows.Forms.DialogResult.OK Then
-                    Dim p As DorvinoPanel = wT.IzbraniPanel
-                    i = slojStarta
+                    ' Both loops must walk the same rows, so the start row is kept in slojStarta. A
+                    ' row belongs to the panel while column 15 is above 1.
+                    Dim i As Integer = k.Sloji.DorvinoPanelSloj
+                    Dim slojStarta As Integer = i
                     Do Until i >= k.Sloji.DefaultView.Count OrElse k.Sloji.DefaultView.Item(i)(15) <= 1
                         Dim s As Sloj = k.PridobiSloj(k.Sloji.DefaultView.Item(i)("idSloj"))
                         If s Is Nothing Then s = New Sloj(k.Id, k.Sloji.DefaultView.Item(i)("idSloj"), 0)
-                        s.Status = eUIradnjeStatus.Popravi
-                        ' Each existing row is matched to the chosen panel's layer by
-                        ' idSkupinaMat. The material data is then refilled from that layer.
-                        Dim sl As DorvinoPanelSloj = p.GetSloj(s("idSkupinaMat"))
-                        Dim m As New Material(sl.idMaterial, sl.idSkupinaMat, True)
-                        s("idVrstaMat") = sl.idVrstaMat
-                        s("VrstaMat") = sl.VrstaMat
-                        s("idSkupinaMat") = sl.idSkupinaMat
-                        s("SkupinaMat") = sl.SkupinaMat
-                        s("idMaterial") = sl.idMaterial
-                        s("ime") = m("ime")
-                        s("lamb") = m("lamb")
-                        s("mi") = m("mi")
-                        s("ro") = m("ro")
-                        s("cp") = m("cp")
-                        s("Debelina") = sl.debelina
-                        s("DebelinaLock") = m("DebelinaLock")
-                        s("mvl") = m("mvl")
-                        s("mmvl") = m("mmvl")
-                        s("dopkon") = m("dopkon")
-                        s("kontrolavl") = m("kontrolavl")
-                        s("dr") = m("dr")
-                        ' This is the same formula as PolniPodatkeSloja, so edited panel layers
-                        ' stay consistent with manual ones.
-                        s("r") = (s("Debelina") / 100) * s("mi")
-                        s("qb") = sl.tip
-                        k.DodajSloj(s)
-                        k.Sloji.AzurirajSloj(s)
+                        ' The current layers are fed to the wizard first so it starts from the
+                        ' existing panel make-up.
+                        wT.UpdateSloj(s("idSkupinaMat"), s("idMaterial"), s("Debelina"))
                         i += 1
                     Loop
-                    lblU.Text = skupni.formatU(k.IzracunajU)
-                End If
+
+                    If wT.ShowDialog = Windows.Forms.DialogResult.OK Then
+                        Dim p As DorvinoPanel = wT.IzbraniPanel
+                        i = slojStarta
+                        Do Until i >= k.Sloji.DefaultView.Count OrElse k.Sloji.DefaultView.Item(i)(15) <= 1
+                            Dim s As Sloj = k.PridobiSloj(k.Sloji.DefaultView.Item(i)("idSloj"))
+                            If s Is Nothing Then s = New Sloj(k.Id, k.Sloji.DefaultView.Item(i)("idSloj"), 0)
+                            s.Status = eUIradnjeStatus.Popravi
+                            ' Each existing row is matched to the chosen panel's layer by
+                            ' idSkupinaMat. The material data is then refilled from that layer.
+                            Dim sl As DorvinoPanelSloj = p.GetSloj(s("idSkupinaMat"))
+                            Dim m As New Material(sl.idMaterial, sl.idSkupinaMat, True)
+                            s("idVrstaMat") = sl.idVrstaMat
+                            s("VrstaMat") = sl.VrstaMat
+                            s("idSkupinaMat") = sl.idSkupinaMat
+                            s("SkupinaMat") = sl.SkupinaMat
+                            s("idMaterial") = sl.idMaterial
+                            s("ime") = m("ime")
+                            s("lamb") = m("lamb")
+                            s("mi") = m("mi")
+                            s("ro") = m("ro")
+                            s("cp") = m("cp")
+                            s("Debelina") = sl.debelina
+                            s("DebelinaLock") = m("DebelinaLock")
+                            s("mvl") = m("mvl")
+                            s("mmvl") = m("mmvl")
+                            s("dopkon") = m("dopkon")
+                            s("kontrolavl") = m("kontrolavl")
+                            s("dr") = m("dr")
+                            ' This is the same formula as PolniPodatkeSloja, so edited panel layers
+                            ' stay consistent with manual ones.
+                            s("r") = (s("Debelina") / 100) * s("mi")
+                            s("qb") = sl.tip
+                            k.DodajSloj(s)
+                            k.Sloji.AzurirajSloj(s)
+                            i += 1
+                        Loop
+                        lblU.Text = skupni.formatU(k.IzracunajU)
+                    End If
+                End Using
         End Select
     End Sub
 
