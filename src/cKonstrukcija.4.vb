@@ -298,8 +298,9 @@ Partial Public Class cKonstrukcija
 
 #Region "Grid"
    Private Sub gridKonstrukcije_AfterSort(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.SortColEventArgs) Handles gridKonstrukcije.AfterSort
-      ' k must be set here, because the current construction is found again by its Id in column 0
-      ' after the sort.
+      ' When k is set, the current construction is found again by its Id in column 0 after the
+      ' sort.
+      If k Is Nothing Then Return
       Dim n As Integer = gridKonstrukcije.FindRow(k.Id, 0, 0, False)
       gridKonstrukcije.Select(n, 1, False)
    End Sub
