@@ -70,7 +70,7 @@ Partial Public Class cKonstrukcijaTla
         skupni.NaslovnaVrstica(Me) = skupni.eNaslovTip.ConaPick
         ' A zone whose SifraN is "000" gets no construction list. The list, the new button and the
         ' action buttons are hidden instead.
-        If skupni.izbranaCona("SifraN") <> "000" Then
+        If skupni.izbranaCona Is Nothing OrElse skupni.izbranaCona("SifraN") <> "000" Then
             PrikaziKonstrukcijePrivate()
         Else
             SkrijSeznam()
@@ -190,11 +190,15 @@ Partial Public Class cKonstrukcijaTla
                 'TU SENDING NI NAPOLNJEN Z REFERENCO NA GRID!!!!
                 Try
                     ' The grid row's key is looked up in konstrukcije to load the full record. If
-                    ' this throws, the message is shown and cKonstrukcija keeps whatever it held
-                    ' before.
+                    ' this throws, the message is shown, cKonstrukcija is cleared and so is the
+                    ' selection, as after a delete.
                     cKonstrukcija = New KonstrukcijaTla(skupni.izbraniProjekt, skupni.izbranaCona, CInt(konstrukcije.Rows.Find(gridKonstrukcije.Rows(gridKonstrukcije.RowSel).Item(0))(0)))
                 Catch ex As Exception
                     MsgBox(ex.Message)
+                    cKonstrukcija = Nothing
+                    gridKonstrukcije.Select(-1, 1, True)
+                    SkrijPrikaziVsebino()
+                    Exit Sub
                 End Try
                 PolniPodatkeOKonstrukciji()
                 ' The buttons are toggled only when their visibility actually changes.
