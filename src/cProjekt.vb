@@ -533,13 +533,17 @@ Public Class cProjekt
         If sfdExp.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' The DataSet name starts with "AngT" because import rejects any file whose DataSet
             ' name lacks that prefix.
-            Dim dsm As New DataSet(String.Format("AngTExp{0}", m.Id))
+            Try
+                Dim dsm As New DataSet(String.Format("AngTExp{0}", m.Id))
 
-            m.NewExport(dsm)
+                m.NewExport(dsm)
 
-            ' The schema is written inline so import, reading with XmlReadMode.Auto, gets the
-            ' column types back.
-            dsm.WriteXml(sfdExp.FileName, XmlWriteMode.WriteSchema)
+                ' The schema is written inline so import, reading with XmlReadMode.Auto, gets the
+                ' column types back.
+                dsm.WriteXml(sfdExp.FileName, XmlWriteMode.WriteSchema)
+            Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
+            End Try
 
         End If
     End Sub
@@ -641,7 +645,13 @@ Public Class cProjekt
             m.NewExport(dsm)
 
             With dsm.Tables("Projekt")
-                .Rows(0).Item("Stavba") += String.Format(" -Copy{0:d.M.yyyy H:mm}", Now)
+                Dim tail As String = String.Format(" -Copy{0:d.M.yyyy H:mm}", Now)
+                Dim lenMax As Integer = 100 - tail.Length
+
+                If .Rows(0).Item("Stavba").ToString.Length > lenMax Then
+                    .Rows(0).Item("Stavba") = .Rows(0).Item("Stavba").ToString.Substring(0, lenMax)
+                End If
+                .Rows(0).Item("Stavba") += tail
                 .Rows(0).Item("unid") = Guid.NewGuid
                 .Rows(0).Item("Datum") = Date.Today
             End With
@@ -656,7 +666,9 @@ Public Class cProjekt
             pgridEventEnabled = True
 
             'izberi importan projekt
-            gridProjekti.Select(1, 1, False)
+            Dim row As Integer = gridProjekti.FindRow(copy.Id, 0, 0, False, True, False)
+
+            gridProjekti.Select(row, 1, False)
         Catch ex As Exception
             MsgBox("Error on project copying: " & ex.Message)
         End Try
