@@ -112,7 +112,7 @@ Public Class cone
         Catch ex As Exception
             Throw New Exception("Get zone" + vbLf + ex.Message)
         Finally
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
         End Try
     End Sub
 
@@ -122,7 +122,12 @@ Public Class cone
     ''' return nothing.
     ''' </summary>
     Public Sub PridobiPoVecId(ByVal ids As String)
-        Dim sql As String = "SELECT idCona, Naziv, NetoVolumen, NetoPovrsina FROM Cona WHERE idProjekt=? and idCona in (" + VarniSeznamId(ids) + ") order by idCona asc"
+        Dim seznam As String = VarniSeznamId(ids)
+        If seznam = "" Then
+            Rows.Clear()
+            Return
+        End If
+        Dim sql As String = "SELECT idCona, Naziv, NetoVolumen, NetoPovrsina FROM Cona WHERE idProjekt=? and idCona in (" + seznam + ") order by idCona asc"
         Dim cmd As OleDb.OleDbCommand
         Dim par As OleDb.OleDbParameter
 
@@ -155,7 +160,7 @@ Public Class cone
         Catch ex As Exception
             Throw New Exception("Get zone" + vbLf + ex.Message)
         Finally
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
         End Try
     End Sub
 
@@ -223,7 +228,7 @@ Public Class cone
         Catch ex As Exception
             Throw New Exception("Get zone" + vbLf + ex.Message)
         Finally
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
         End Try
     End Sub
 
@@ -280,7 +285,7 @@ Public Class cone
         Catch ex As Exception
             Throw New Exception("Get unheated zone" + vbLf + ex.Message)
         Finally
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
         End Try
     End Sub
 
@@ -323,11 +328,11 @@ Public Class cone
                         vrstica(c) = dr.GetValue(c)
                     Next
 
-                    If c = 2 Then
-                        If vrstica(c) Is Nothing OrElse vrstica(c) Is DBNull.Value OrElse vrstica(c) = 0 Then
-                            vrstica(1) = "Vse cone"
-                            vrstica(2) = pNetoVolumenVseh
-                        End If
+                    ' A row with no volume (column 2) is shown as all zones, with their total
+                    ' volume.
+                    If vrstica(2) Is Nothing OrElse vrstica(2) Is DBNull.Value OrElse vrstica(2) = 0 Then
+                        vrstica(1) = "Vse cone"
+                        vrstica(2) = pNetoVolumenVseh
                     End If
                     Rows.Add(vrstica)
                 End While
@@ -335,7 +340,7 @@ Public Class cone
         Catch ex As Exception
             Throw New Exception("Get unenlightened zone" + vbLf + ex.Message)
         Finally
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
         End Try
     End Sub
 
@@ -372,7 +377,7 @@ Public Class cone
         Catch ex As Exception
             Throw New Exception("Get volume and surface area of " & ChrW(&H200B) & ChrW(&H200B) & "all zones" + vbLf + ex.Message)
         Finally
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
         End Try
     End Sub
 
@@ -391,10 +396,14 @@ Public Class cone
 
         ' execute query
         dr = cmd.ExecuteReader()
-        If dr.HasRows Then
-            dr.Read()
-            Return dr.GetDouble(0)
-        End If
+        Try
+            If dr.HasRows Then
+                dr.Read()
+                If Not dr.IsDBNull(0) Then Return dr.GetDouble(0)
+            End If
+        Finally
+            dr.Close()
+        End Try
         Return 0
 
     End Function
@@ -422,16 +431,20 @@ Public Class cone
         ' execute query
         dr = cmd.ExecuteReader()
 
-        If dr.HasRows Then
-            While dr.Read()
-                Dim visina = dr.GetDouble(1)
-                If visina < 4 Then
-                    vrni("0") &= "," & dr.GetInt32(0).ToString()
-                Else
-                    vrni("4") &= "," & dr.GetInt32(0).ToString()
-                End If
-            End While
-        End If
+        Try
+            If dr.HasRows Then
+                While dr.Read()
+                    Dim visina = dr.GetDouble(1)
+                    If visina < 4 Then
+                        vrni("0") &= "," & dr.GetInt32(0).ToString()
+                    Else
+                        vrni("4") &= "," & dr.GetInt32(0).ToString()
+                    End If
+                End While
+            End If
+        Finally
+            dr.Close()
+        End Try
 
         ' Drops the leading comma. A group with no zones stays an empty string.
         If vrni("0").ToString().Length > 0 Then vrni("0") = vrni("0").ToString().Substring(1)
@@ -450,11 +463,11 @@ Public Class cone
         Dim visina As Double
         Dim sumNetoPovrsina As Double = 0.0
         Dim count As Integer = 0
+        Dim dr As OleDb.OleDbDataReader = Nothing
         Try
             Dim sql As String = "SELECT Visina, NetoPovrsina From cona where idCona in (" + VarniSeznamId(seznamCon) + ")"
 
             Dim cmd As OleDb.OleDbCommand
-            Dim dr As OleDb.OleDbDataReader = Nothing
 
             ' OleDbCommand object
             cmd = New OleDb.OleDbCommand(sql, con)
@@ -481,6 +494,8 @@ Public Class cone
 
         Catch ex As Exception
             res = 0.0
+        Finally
+            If dr IsNot Nothing Then dr.Close()
         End Try
 
         Return res
