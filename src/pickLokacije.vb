@@ -94,14 +94,18 @@ Public Class pickLokacije
                         frmLokacija.Location = p
                         frmLokacija.lblNaslov.Text = "Add location"
 
-                        ' Any result but Yes leaves the project unchanged.
-                        If frmLokacija.ShowDialog(Application.OpenForms(0)) <> DialogResult.Yes Then Exit Sub
+                        Try
+                            ' Any result but Yes leaves the project unchanged.
+                            If frmLokacija.ShowDialog(Application.OpenForms(0)) <> DialogResult.Yes Then Exit Sub
 
-                        Dim objektProjektNov As cProjekt = DirectCast(pParControl, cProjekt)
-                        objektProjektNov.m("idKoordinate") = frmLokacija.Podatki.Id
-                        objektProjektNov.m("Drzava") = frmLokacija.Podatki("Drzava")
-                        objektProjektNov.m("Kraj") = frmLokacija.Podatki("Kraj")
-                        objektProjektNov.txtLokacija.MyText = frmLokacija.Podatki("Drzava") + "/" + frmLokacija.Podatki("Kraj")
+                            Dim objektProjektNov As cProjekt = DirectCast(pParControl, cProjekt)
+                            objektProjektNov.m("idKoordinate") = frmLokacija.Podatki.Id
+                            objektProjektNov.m("Drzava") = frmLokacija.Podatki("Drzava")
+                            objektProjektNov.m("Kraj") = frmLokacija.Podatki("Kraj")
+                            objektProjektNov.txtLokacija.MyText = frmLokacija.Podatki("Drzava") + "/" + frmLokacija.Podatki("Kraj")
+                        Finally
+                            frmLokacija.Dispose()
+                        End Try
 
                         Exit Sub
                     End If
