@@ -65,6 +65,7 @@ Public Class pickSkupinaMat
                             KonstrSK.cInputSloj.Item("idSkupinaMat") = frm.Id
                             KonstrSK.txtMatVSkupini.MyText = frm.Podatki("Naziv")
                         End If
+                        frm.Dispose()
                     Else
                         ' Grid row index is used directly as the data source row index. This holds
                         ' only while there are no fixed rows and no sorting.
@@ -97,6 +98,7 @@ Public Class pickSkupinaMat
                             KonstrSK.cInputSloj.Item("idSkupinaMat") = frm.Id
                             KonstrSK.txtMatVSkupini.MyText = frm.Podatki("Naziv")
                         End If
+                        frm.Dispose()
                     Else
                         KonstrSK.cInputSloj.Item("idSkupinaMat") = pSkupinaMat.Rows(Grid.RowSel).Item(0)
                         KonstrSK.txtMatVSkupini.MyText = pSkupinaMat.Rows(Grid.RowSel).Item(kolona)
