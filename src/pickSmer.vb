@@ -32,7 +32,7 @@ Public Class pickSmer
                 Grid.Item(1, 0) = "SE,SW"
                 Grid.Item(2, 0) = "E,W"
                 Grid.Item(3, 0) = "NE,NW"
-                Grid.Item(4, 0) = "W"
+                Grid.Item(4, 0) = "N"
             Case Else
                 ' 8 rows × 19 px + 2 px border = 154.
                 Me.Height = 154
