@@ -23,6 +23,8 @@ Public Class wizTPKonstrukcija
     Private idSkMatPlocevinaZPrezrac As Integer
     Private idSkMatIzolacija As Integer
 
+    Private naloženeSlike As New List(Of Image)
+
     ''' <summary>
     ''' This returns Nothing until a picture has been clicked.
     ''' </summary>
@@ -120,7 +122,10 @@ Public Class wizTPKonstrukcija
             objButton.TabIndex = CType(Me.tp.Rows.Item(intCounter).Item("idTP"), Integer)
             objButton.Tag = New With {.Naziv = tp.Rows(intCounter).Item("Naziv"), .Nastavitve = tp.Rows(intCounter).Item("Nastavitve")}
             ' The image path is resolved relative to the current working directory.
-            objButton.BackgroundImage = Image.FromFile(CStr("." + tp.Rows(intCounter).Item("PotSlika")))
+            Using img As Image = Image.FromFile(CStr("." + tp.Rows(intCounter).Item("PotSlika")))
+                objButton.BackgroundImage = New Bitmap(img)
+            End Using
+            naloženeSlike.Add(objButton.BackgroundImage)
             objButton.BackgroundImageLayout = ImageLayout.Center
             AddHandler objButton.Click, AddressOf Me.btns_Click
             Me.pnlSelectImages.Controls.Add(objButton)
@@ -212,6 +217,13 @@ Public Class wizTPKonstrukcija
 
         ' This must run after tip is handled, because LoadImages queries the panels of that type.
         LoadImages()
+    End Sub
+
+    Private Sub wizTPKonstrukcija_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        For Each img As Image In naloženeSlike
+            If img IsNot selectedImage Then img.Dispose()
+        Next
+        naloženeSlike.Clear()
     End Sub
 
     Private Function IzracunjaPozicijoZaPick(ByVal txt As cTextBox) As System.Drawing.Point
