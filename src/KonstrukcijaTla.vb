@@ -638,7 +638,7 @@ Public Class KonstrukcijaTla
         Catch ex As Exception
             Throw New Exception("Get ground construction for export" & ControlChars.Lf & ex.Message)
         Finally
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
         End Try
 
     End Function
@@ -773,7 +773,7 @@ Public Class KonstrukcijaTla
         Catch ex As Exception
             Throw New Exception("Get ground construction" & ControlChars.Lf & ex.Message)
         Finally
-            dr.Close()
+            If dr IsNot Nothing Then dr.Close()
         End Try
     End Sub
 

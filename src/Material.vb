@@ -135,7 +135,7 @@ Public Class Material
         Catch ex As Exception
             Throw New Exception("Get material" & vbLf & ex.Message)
         Finally
-            reader.Close()
+            If reader IsNot Nothing Then reader.Close()
         End Try
 
     End Sub
@@ -187,7 +187,7 @@ Public Class Material
         Catch ex As Exception
             Throw New Exception("Get material" & vbLf & ex.Message)
         Finally
-            reader.Close()
+            If reader IsNot Nothing Then reader.Close()
         End Try
 
     End Sub
@@ -270,7 +270,7 @@ Public Class Material
         Catch ex As Exception
             Throw New Exception("Get material for export" & vbLf & ex.Message)
         Finally
-            reader.Close()
+            If reader IsNot Nothing Then reader.Close()
         End Try
 
     End Function
@@ -373,7 +373,7 @@ Public Class Material
         Catch ex As Exception
             Throw New Exception("Is manualy" & vbLf & ex.Message)
         Finally
-            reader.Close()
+            If reader IsNot Nothing Then reader.Close()
         End Try
 
     End Function

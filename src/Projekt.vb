@@ -355,7 +355,7 @@ Public Class Projekt
         Catch ex As Exception
             Throw New Exception("Get project" & vbLf & ex.Message)
         Finally
-            reader.Close()
+            If reader IsNot Nothing Then reader.Close()
         End Try
 
     End Sub
@@ -430,7 +430,7 @@ Public Class Projekt
         Catch ex As Exception
             Throw New Exception("Get location data" & vbLf & ex.Message)
         Finally
-            reader.Close()
+            If reader IsNot Nothing Then reader.Close()
         End Try
 
     End Sub
@@ -1060,7 +1060,7 @@ Public Class Projekt
         Catch ex As Exception
             Throw New Exception("Get project for export" & vbLf & ex.Message)
         Finally
-            reader.Close()
+            If reader IsNot Nothing Then reader.Close()
         End Try
 
     End Function
