@@ -62,6 +62,7 @@ Public Class ConeTest
         Izracunaj(Of CalcViriP)("calcViriP_Click", Sub(c)
             c.txtDanUr.MyText = "12"
             c.txtRazsvetljava.MyText = "2"
+            c.txtMocNaprav.MyText = ""
             c.txtMocNaprav.MyText = "320"
             c.txtStLjudi.MyText = "4"
             c.txtNocViri.MyText = "1"

@@ -102,6 +102,9 @@ Public Class KonstrukcijeTest
         Pomoc.Klikni(v, "btnBrisi_Click")
         Assert.Equal("0 0", Vrednost("count(*)", kopija) & " " & Vrednost("count(*)", kopija, "Sloj"))
         Assert.Equal(2, v.gridKonstrukcije.Rows.Count)
+        ' With no construction selected, a click on the Name header sorts the list.
+        KontroleTest.Klikni(v.gridKonstrukcije, 0, 1)
+        Assert.Equal("Wall", v.gridKonstrukcije(1, 1))
     End Sub
 
     <Fact>

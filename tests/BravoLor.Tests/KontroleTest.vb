@@ -11,7 +11,7 @@ Public Class KontroleTest
         Application.DoEvents()
     End Sub
 
-    Private Shared Sub Klikni(ByVal g As C1FlexGrid, ByVal vrstica As Integer, ByVal stolpec As Integer, Optional ByVal dvakrat As Boolean = False)
+    Friend Shared Sub Klikni(ByVal g As C1FlexGrid, ByVal vrstica As Integer, ByVal stolpec As Integer, Optional ByVal dvakrat As Boolean = False)
         Dim r As Drawing.Rectangle = g.GetType().GetMethod("CellRect", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {vrstica, stolpec})
         Dim e As New MouseEventArgs(MouseButtons.Left, 1, r.X + 3, r.Y + 3, 0)
         Dogodek(g, "OnMouseDown", e)

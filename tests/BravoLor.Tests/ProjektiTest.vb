@@ -146,6 +146,12 @@ Public Class ProjektiTest
         Assert.Contains(" -Copy", g(1, 1))
         Assert.Equal(2, Stevilo("SELECT COUNT(*) FROM Cona WHERE Naziv = 'Zone 1'"))
         Assert.Single(Pomoc.Sporocila)
+
+        ' Duplicated again with the list sorted by name: the copy is the project selected.
+        KontroleTest.Klikni(g, 0, 1)
+        Pomoc.Klikni(v, "mnuPodvoji_Click")
+        Assert.Equal(Stevilo("SELECT max(idProjekt) FROM Projekt"), skupni.izbraniProjekt.Id)
+        Assert.Equal(skupni.izbraniProjekt("Stavba"), g(g.RowSel, 1))
     End Sub
 
     <Fact>
