@@ -687,6 +687,7 @@ Public Class KonstrukcijaTla
 
         'preberemo rezervirani id, ki smo ga dali sloju
         pId = skupni.PridobiIdent()
+        pNov = False
         PridobiKonstrukcijo()
         ' Selects the exported layers of the old id with idMode 1; each becomes a new Sloj under
         ' the new pId.

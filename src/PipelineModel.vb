@@ -215,6 +215,7 @@ Public Class ToplotniMost
         ' pId is read from skupni.PridobiIdent only after the insert, so these two calls must stay
         ' in this order.
         pId = skupni.PridobiIdent
+        pNov = False
     End Sub
     Private Sub PridobiToplotniMost()
         Dim cmd2 As System.Data.OleDb.OleDbCommand
