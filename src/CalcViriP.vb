@@ -120,7 +120,7 @@ Public Class CalcViriP
 
     End Sub
 
-    Private Sub CalcPomoc_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub CalcViriP_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         txtDanUr.MyText = pDanUr
         txtNocUr.MyText = pNocUr

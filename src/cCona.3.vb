@@ -338,7 +338,7 @@ Partial Public Class cCona
 
 #Region " Toolbar event handlers "
 
-    Private Sub pickNeto_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles calcNeto.Click
+    Private Sub calcNeto_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles calcNeto.Click
         If txtBrutoProstor.MyText <> "" Then
             ' Estimates net volume as 80 % of gross, rounded to two decimals: 250 → 200.
             txtNetoProstor.MyText = Math.Round(CDbl(txtBrutoProstor.MyText) * 0.8, 2)

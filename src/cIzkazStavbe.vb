@@ -160,7 +160,7 @@ Public Class cIzkazStavbe
     End Sub
 
 
-    Private Sub btnIzpis_Click(sender As System.Object, e As System.EventArgs) Handles btnIzkaz.Click
+    Private Sub btnIzkaz_Click(sender As System.Object, e As System.EventArgs) Handles btnIzkaz.Click
         Dim o As New frmPrintIzkazStavbe(pIzkaz)
         o.Show()
 

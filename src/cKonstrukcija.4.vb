@@ -474,7 +474,7 @@ Partial Public Class cKonstrukcija
 #End Region
 
 
-   Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDodajDorvino.Click
+   Private Sub btnDodajDorvino_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDodajDorvino.Click
       Dim objpoint As Point = btnDodajDorvino.Location
       objpoint.Offset(0, btnDodajDorvino.Height)
       ' The menu opens just below the button, in gbSloji coordinates.

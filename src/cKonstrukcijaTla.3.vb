@@ -150,7 +150,7 @@ Partial Public Class cKonstrukcijaTla
         End If
     End Sub
 
-    Private Sub cKonstrukcija_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub cKonstrukcijaTla_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' These are the panels' Top positions as laid out at load.
         origTopUValue = pnlUvalue.Top
         origTopUValueType = pnlUType.Top

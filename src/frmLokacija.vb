@@ -80,7 +80,7 @@ Public Class frmLokacija
 
     End Function
 
-    Private Sub frmTipOkno_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmLokacija_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ' An Id of -1 means a new location, so nothing is loaded into the boxes.
         If (pId = -1) Then
             pLokacija = New Lokacija(True)
@@ -177,7 +177,7 @@ Public Class frmLokacija
 
     End Sub
 
-    Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles btnCopy.Click
+    Private Sub btnCopy_Click(sender As System.Object, e As System.EventArgs) Handles btnCopy.Click
         Dim poc As pickLokacije
         poc = New pickLokacije
         poc.addEmpty = False

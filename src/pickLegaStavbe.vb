@@ -43,7 +43,7 @@ Public Class pickLegaStavbe
         End If
     End Sub
 
-    Private Sub pickNacinGradnje_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
+    Private Sub pickLegaStavbe_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
         ' Only a click sets pPrenos, so closing by losing focus writes nothing back. The parent is
         ' matched by type name before the cast, and any other parent gets no result.
         If pPrenos AndAlso Not pParControl Is Nothing AndAlso _

@@ -29,7 +29,7 @@ Public Class pickLokacije
         End Set
     End Property
 
-    Private Sub pickObcina_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub pickLokacije_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         pLokacije = New Lokacije
         pLokacije.Pridobi(addEmpty)
 
@@ -64,7 +64,7 @@ Public Class pickLokacije
     End Sub
 
     Dim frmLokacija As frmLokacija = Nothing
-    Private Sub obcineGrid_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lokacijeGrid.Click
+    Private Sub lokacijeGrid_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lokacijeGrid.Click
         If Not izhodEnabled Then
             Return
         End If
@@ -78,7 +78,7 @@ Public Class pickLokacije
         End If
     End Sub
     
-    Private Sub pickObcina_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
+    Private Sub pickLokacije_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
         If pPrenos Then
             If Not pParControl Is Nothing AndAlso pParControl.GetType().Name = "cProjekt" Then
                 If addEmpty Then

@@ -14,7 +14,7 @@ Public Class pickSkupinaMat
     Private kolona As Int16 = 2
     Private pIdVrstaMat As Integer
 
-    Private Sub pickVrstaMat_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub pickSkupinaMat_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         pSkupinaMat = New SkupineMat(pIdVrstaMat)
         ' The argument is a Boolean comparison of pIdVrstaMat with idVrstaMatMoji, not an id.

@@ -96,7 +96,7 @@ Public Class wizTPKUpdate
     ''' Set tip before showing the form. For any other tip the layer ids stay 0, and the roof case
     ''' never sets the ventilated outer-sheet id.
     ''' </summary>
-    Private Sub wizOg1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub wizTPKUpdate_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Select Case tip
             Case DorvinoPaneli.eVrstaPanelov.QBISSONE
                 Me.Text = "Change of Qbiss One panel"
@@ -157,7 +157,7 @@ Public Class wizTPKUpdate
         Return p1
     End Function
 
-    Private Sub pickPlocevina_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pickPlocevinaN.Click
+    Private Sub pickPlocevinaN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pickPlocevinaN.Click
         Dim fm As New pickMat
         fm.RefreshPodatki = AddressOf RefreshPlocevinaNCallBackFn
         fm.parControl = Me

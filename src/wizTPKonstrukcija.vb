@@ -163,7 +163,7 @@ Public Class wizTPKonstrukcija
         Return strReturn + strtemp
     End Function
 
-    Private Sub wizOg1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub wizTPKonstrukcija_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         pnlOpis.Visible = True
         Me.btnNaprej.Enabled = False
 
@@ -234,7 +234,7 @@ Public Class wizTPKonstrukcija
         Return loc
     End Function
 
-    Private Sub pickPlocevina_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pickPlocevinaN.Click
+    Private Sub pickPlocevinaN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pickPlocevinaN.Click
         Dim f As New pickMat
         f.RefreshPodatki = AddressOf RefreshPlocevinaNCallBackFn
         f.parControl = Me

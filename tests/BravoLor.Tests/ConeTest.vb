@@ -39,7 +39,7 @@ Public Class ConeTest
         Pomoc.Klikni(v, "pickNamembnost_Click") : Pomoc.Izberi("2", 0)
         v.txtNaziv.MyText = naziv
         v.txtBrutoProstor.MyText = neto / 0.8
-        Pomoc.Klikni(v, "pickNeto_Click")
+        Pomoc.Klikni(v, "calcNeto_Click")
         v.txtNetoPovrsina.MyText = neto / 2.5
         v.txtVisina.MyText = "2.5"
         v.txtSirina.MyText = "10"

@@ -101,7 +101,7 @@ Public Class TiskTest
             Assert.Contains(s, Besedilo(st))
         Next
         Assert.Equal(1, Predogled(st))
-        Dim iz As frmPrintIzkazStavbe = Odpri(Of frmPrintIzkazStavbe)(v, "btnIzpis_Click")
+        Dim iz As frmPrintIzkazStavbe = Odpri(Of frmPrintIzkazStavbe)(v, "btnIzkaz_Click")
         For Each s As String In {v.lblHT_P.LabelText, v.lblQNH.LabelText & vbLf & v.lblQNH2.LabelText, "Energy need for heating (QNH)" & vbLf & "kWh" & vbLf & Mesecno(v, 2)}
             Assert.Contains(s, Besedilo(iz))
         Next
