@@ -286,13 +286,13 @@ Public Class Projekt
             col = pMesecniPodatki.Columns.Add("Sevanje", Type.GetType("System.Double"))
 
             For i As Short = 0 To 11
-                Dim riw As DataRow
-                riw = pMesecniPodatki.NewRow
-                riw("Mesec") = Meseci(i)
-                riw("Temp") = 0
-                riw("Vlaznost") = 0
-                riw("Sevanje") = 0
-                pMesecniPodatki.Rows.Add(riw)
+                Dim vrstica As DataRow
+                vrstica = pMesecniPodatki.NewRow
+                vrstica("Mesec") = Meseci(i)
+                vrstica("Temp") = 0
+                vrstica("Vlaznost") = 0
+                vrstica("Sevanje") = 0
+                pMesecniPodatki.Rows.Add(vrstica)
             Next
         Else
             For i As Short = 0 To 11

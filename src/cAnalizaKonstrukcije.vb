@@ -84,9 +84,9 @@ Public Class cAnalizaKonstrukcije
 
                 ' Every cell of the six-column range gets the month name, so the fixed top row
                 ' carries one label per month block.
-                Dim mPriweid As CellRange = .GetCellRange(0, cHide + ii * 6, 0, cHide + ii * 6 + 5)
-                mPriweid.Data = Meseci(ii)
-                mPriweid.StyleDisplay.TextAlign = TextAlignEnum.CenterCenter
+                Dim glavaMeseca As CellRange = .GetCellRange(0, cHide + ii * 6, 0, cHide + ii * 6 + 5)
+                glavaMeseca.Data = Meseci(ii)
+                glavaMeseca.StyleDisplay.TextAlign = TextAlignEnum.CenterCenter
 
                 .Item(1, cHide + ii * 6) = "T"
                 .Item(1, cHide + ii * 6 + 1) = "p"

@@ -501,7 +501,7 @@ Partial Public Class cCona
 
     Private Function PreveriPodatke() As Boolean
         ' preveri, če so zahtevana polja izpolnjena
-        Dim POkonci As Boolean = True
+        Dim ok As Boolean = True
         ' Only direct children of pnlVsebina are checked. Text boxes inside nested panels such as
         ' pnlPred, or controls whose type name is not exactly "cTextBox", are skipped.
         For i As Int16 = 0 To pnlVsebina.Controls.Count - 1
@@ -514,23 +514,23 @@ Partial Public Class cCona
                     If Trim(vnositxt.MyText) = "" Then
                         MsgBox(vnositxt.ErrorMessage, MsgBoxStyle.Critical, "Error")
                         vnositxt.Focus()
-                        POkonci = False
+                        ok = False
                         Exit For
                     End If
                 End If
             End If
         Next
         ' preverim če so consistent vsi podatki
-        If POkonci Then
+        If ok Then
             ' Ventilation consistency is checked only after all required fields pass. A failure of
             ' either the all-year or the summer check gives the same message.
             If Not (KontrolaPrezracevanja()) OrElse Not (KontrolaPrezracevanjaPoleti()) Then
                 MsgBox("Plese choose Mechanical with heat recovery", MsgBoxStyle.Exclamation, "Opozorilo")
-                POkonci = False
+                ok = False
             End If
         End If
 
-        Return POkonci
+        Return ok
     End Function
 
 

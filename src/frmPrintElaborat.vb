@@ -1046,20 +1046,20 @@ Public Class frmPrintElaborat
         ' 2 systems use columns 3 and 4, electricity column 5 and the total column 6.
         Dim stevec As Integer = 2
 
-        Dim sistemiEger As String = ""
+        Dim energijaSistemov As String = ""
         Dim item As DictionaryEntry
-        Dim prodjugude As KazalnikiSistema
+        Dim kazalniki As KazalnikiSistema
         tmpTable = tmpRT.Tables.GetItem(101)
         For Each item In pElaboratUre.IzkazStavbe.KazalnikiSistemov()
             stevec = stevec + 1
-            prodjugude = item.Value
+            kazalniki = item.Value
             ' This collects one "source: delivered energy" line per system, and field 112 prints
             ' the result.
-            sistemiEger = sistemiEger & prodjugude.VirEnergije & ": " & prodjugude.DovedenaEnergija.ToString("#0") & vbNewLine & " "
-            tmpTable.Cells.GetItem(3, stevec).Text = prodjugude.VirEnergije
-            tmpTable.Cells.GetItem(4, stevec).Text = prodjugude.DovedenaEnergija.ToString("#0")
-            tmpTable.Cells.GetItem(5, stevec).Text = prodjugude.FaktorPretvorbeEnergija.ToString("#0.#")
-            tmpTable.Cells.GetItem(6, stevec).Text = prodjugude.PrimarnaEnergija.ToString("#0")
+            energijaSistemov = energijaSistemov & kazalniki.VirEnergije & ": " & kazalniki.DovedenaEnergija.ToString("#0") & vbNewLine & " "
+            tmpTable.Cells.GetItem(3, stevec).Text = kazalniki.VirEnergije
+            tmpTable.Cells.GetItem(4, stevec).Text = kazalniki.DovedenaEnergija.ToString("#0")
+            tmpTable.Cells.GetItem(5, stevec).Text = kazalniki.FaktorPretvorbeEnergija.ToString("#0.#")
+            tmpTable.Cells.GetItem(6, stevec).Text = kazalniki.PrimarnaEnergija.ToString("#0")
         Next
         stevec = stevec + 1
         ' electricity tudi v tabelo
@@ -1128,7 +1128,7 @@ Public Class frmPrintElaborat
                 Case 111
                     tf.Text = pElaboratUre.IzkazStavbe.LetnaVrToplotaElektrika("Total electricity use (Wf)").ToString("#0")
                 Case 112
-                    tf.Text = sistemiEger
+                    tf.Text = energijaSistemov
                 Case 113
                     tf.Text = pElaboratUre.IzkazStavbe.KazalnikiSkupaj.PrimarnaEnergija.ToString("#0")
                 Case 114

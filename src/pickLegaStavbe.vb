@@ -48,10 +48,10 @@ Public Class pickLegaStavbe
         ' matched by type name before the cast, and any other parent gets no result.
         If pPrenos AndAlso Not pParControl Is Nothing AndAlso _
             pParControl.GetType().Name = "cCona" Then
-            Dim objektOjdenik As cCona = DirectCast(pParControl, cCona)
+            Dim objektCona As cCona = DirectCast(pParControl, cCona)
             ' Column 1 is the shown text and column 0 the code stored in LegaStavbe.
-            objektOjdenik.txtLega.MyText = Grid(Grid.RowSel, 1)
-            objektOjdenik.j("LegaStavbe") = Grid(Grid.RowSel, 0)
+            objektCona.txtLega.MyText = Grid(Grid.RowSel, 1)
+            objektCona.j("LegaStavbe") = Grid(Grid.RowSel, 0)
         End If
 
 

@@ -23,7 +23,7 @@ Public Class wizTPKonstrukcija
     Private idSkMatPlocevinaZPrezrac As Integer
     Private idSkMatIzolacija As Integer
 
-    Private naloženeSlike As New List(Of Image)
+    Private nalozeneSlike As New List(Of Image)
 
     ''' <summary>
     ''' This returns Nothing until a picture has been clicked.
@@ -125,7 +125,7 @@ Public Class wizTPKonstrukcija
             Using img As Image = Image.FromFile(CStr("." + tp.Rows(intCounter).Item("PotSlika")))
                 objButton.BackgroundImage = New Bitmap(img)
             End Using
-            naloženeSlike.Add(objButton.BackgroundImage)
+            nalozeneSlike.Add(objButton.BackgroundImage)
             objButton.BackgroundImageLayout = ImageLayout.Center
             AddHandler objButton.Click, AddressOf Me.btns_Click
             Me.pnlSelectImages.Controls.Add(objButton)
@@ -220,10 +220,10 @@ Public Class wizTPKonstrukcija
     End Sub
 
     Private Sub wizTPKonstrukcija_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
-        For Each img As Image In naloženeSlike
+        For Each img As Image In nalozeneSlike
             If img IsNot selectedImage Then img.Dispose()
         Next
-        naloženeSlike.Clear()
+        nalozeneSlike.Clear()
     End Sub
 
     Private Function IzracunjaPozicijoZaPick(ByVal txt As cTextBox) As System.Drawing.Point
