@@ -1,4 +1,4 @@
-''' <summary>Layer status under the name cKonstrukcija.5.vb uses; the value is that of Sloj.eStatus.Izbrisan.</summary>
+''' <summary>Layer status under the name cKonstrukcija.Vrste.vb uses; the value is that of Sloj.eStatus.Izbrisan.</summary>
 Public Enum Status
     Brisi = 3
 End Enum
