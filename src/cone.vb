@@ -383,8 +383,8 @@ Public Class cone
 
 
     ''' <summary>
-    ''' Highest Visina among the listed zones, with no project filter. Returns 0 when the reader has
-    ''' no rows.
+    ''' Highest Visina among the listed zones, with no project filter. Returns 0 when no listed zone
+    ''' has a height.
     ''' </summary>
     Public Shared Function PridobiMaxVisino(ByVal seznamCon As String) As Double
         Dim sql As String = "SELECT max (Visina) as VisinaCone From cona where idCona in  (" + VarniSeznamId(seznamCon) + ")"
