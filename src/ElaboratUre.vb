@@ -252,7 +252,7 @@ Public Class ElaboratUre
         Dim iKonstrukcije As Konstrukcije
 
         For Each iCona In pListCone
-            iKonstrukcije = New Konstrukcije(pProjekt, iCona, cKonstrukcija.eVrstaKonstrukcije.Zunanje)
+            iKonstrukcije = New Konstrukcije(pProjekt, iCona, cKonstrukcija.eVrstaKonstrukcije.Notranje)
             iKonstrukcije.Pridobi()
 
             For j As Integer = 0 To iKonstrukcije.Rows.Count - 1

@@ -663,7 +663,7 @@ Public Class KonstrukcijaTla
         slojTip.Pridobi()
 
         ' Pending layer changes in pTempSloji are not part of the export.
-        For row As Integer = 0 To Sloji.Rows.Count - 1
+        For row As Integer = 0 To slojTip.Rows.Count - 1
             Dim slojTla As New Sloj(pId, slojTip.Rows(row).Item(0), 0)
             slojTla.NewExport(eds)
         Next

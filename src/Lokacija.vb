@@ -548,12 +548,13 @@ Public Class Lokacija
         If tFactors Is Nothing OrElse forceNew Then
             Me.GetFaktorjiBaza()
 
-            If pPodatki("ZemSirina") = 0 Then
+            If pPodatki("ZemSirina") = 0 AndAlso tSevanje.Rows.Count > 0 Then
                 For i As Integer = 1 To 48
                     For j As Integer = 2 To 14
                         ' With no latitude, the factors are derived from the stored table as each
                         ' row divided by the base row 0. For example, 120 / 100 gives 1.2. This
-                        ' needs tSevanje and tFactors to have at least 49 rows.
+                        ' needs tSevanje and tFactors to have at least 49 rows. An empty table (a new
+                        ' location) keeps the stored factors of latitude 0.
                         tFactors.Rows(i).Item(j) = tSevanje.Rows(i).Item(j) / tSevanje.Rows(0).Item(j)
                     Next
                 Next

@@ -447,9 +447,10 @@ Public Class Projekt
 
     Private Sub PridobiTabeloSevanje()
 
-        ' With no stored XML, an empty keyed table is built; a table from an earlier location is
-        ' kept as it is, because PripraviTabeloSevanje only builds one when there is none.
+        ' With no stored XML, an empty keyed table is built, also in place of a table from an
+        ' earlier location.
         If IsDBNull(pProjekt("ConaSoncnoSevanje")) OrElse pProjekt("ConaSoncnoSevanje") = "" Then
+            tSevanje = Nothing
             PripraviTabeloSevanje()
             Exit Sub
         End If

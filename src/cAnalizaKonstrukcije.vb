@@ -124,7 +124,10 @@ Public Class cAnalizaKonstrukcije
         ' Pavšalne vrednosti
         txtU.LabelText = Format(Me.pKonstrukcija("Ucalc"), "#0.000")
         txtMaxKondenzat.LabelText = Format(Me.pKonstrukcija.MaxKondenzat, "#0.###")
-        txtTopVpojnost.LabelText = Format(Me.pKonstrukcija.PovrsinskiFaktor(0), "#0.00")
+        ' Thermal effusivity √(λ·ρ·c) of the inner layer, the first from the Rai side, in kJ/m²Ks^0.5.
+        With Me.pKonstrukcija.Sloji
+            txtTopVpojnost.LabelText = If(.Rows.Count = 0, "", Format(Math.Sqrt(.Rows(0)("lamb") * .Rows(0)("ro") * .Rows(0)("cp")) / 1000, "#0.00"))
+        End With
         txtFaktorPovrsine.LabelText = Format(Me.pKonstrukcija.PovrsinskiFaktor(0), "#0.00")
 
         txtKondenzacijaPovrsina.LabelText = Me.pKonstrukcija.KondenzacijaNaPovrsisniStr()

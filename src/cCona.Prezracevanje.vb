@@ -51,6 +51,11 @@ Partial Public Class cCona
     End Sub
 
     Private Sub pickIzmenjava_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pickIzmenjava.Click
+        ' The result is converted with the net volume, so the dialog does not open without one.
+        If Trim(txtNetoProstor.MyText) = "" Then
+            MsgBox(txtNetoProstor.ErrorMessage, MsgBoxStyle.Critical, "Error")
+            Exit Sub
+        End If
         Dim frm As CalcPrezrac = New CalcPrezrac
         frm.Location = IzracunjaPozicijoZaCalc(pickIzmenjava, frm.Width)
         ' The second start value matches what CalculateValue returns for each type: the rate for
@@ -197,6 +202,11 @@ Partial Public Class cCona
     End Sub
 
     Private Sub pickIzmenjavaP_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pickIzmenjavaP.Click
+        ' The result is converted with the net volume, so the dialog does not open without one.
+        If Trim(txtNetoProstor.MyText) = "" Then
+            MsgBox(txtNetoProstor.ErrorMessage, MsgBoxStyle.Critical, "Error")
+            Exit Sub
+        End If
         Dim frm As CalcPrezrac = New CalcPrezrac
         frm.Location = IzracunjaPozicijoZaCalc(pickIzmenjavaP, frm.Width)
 

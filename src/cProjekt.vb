@@ -558,6 +558,7 @@ Public Class cProjekt
         If ofd.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Try
                 Dim idProjekt As Integer
+                Dim delP As Projekt = Nothing
                 Dim dsm As New DataSet
 
                 Dim settings As New System.Xml.XmlReaderSettings()
@@ -577,15 +578,14 @@ Public Class cProjekt
 
                 If idProjekt > 0 Then
                     ' Projekt ze obstaja, vprasaj kaj narediti
-                    ' Ce potrdi, potem najprej brise vse tabele
+                    ' Ce potrdi, potem po uvozu brise vse tabele
                     ' Ce ne potem spremeni datum in naziv projekta
                     If MsgBox("Project already exists. Overwrite?", MsgBoxStyle.YesNo, "Project import") = MsgBoxResult.Yes Then
                         ' Izbrise vse related tabele
-                        Dim delP As Projekt = New Projekt(idProjekt)
+                        delP = New Projekt(idProjekt)
 
-                        ' Overwrite deletes the stored project first; the import below then
-                        ' recreates it with the same unid.
-                        delP.Brisi()
+                        ' Overwrite deletes the stored project once the import below has made it
+                        ' again with the same unid, so a failed import keeps it.
                     Else
                         ' Keeping both gives the copy a new unid, today's date and a suffixed
                         ' name. With a 22-char tail, lenMax is 78, so a 90-char name is cut to 78
@@ -622,6 +622,7 @@ Public Class cProjekt
                 Dim ie As New Projekt(True)
 
                 ie.NewImport(dsm)
+                If delP IsNot Nothing Then delP.Brisi()
 
                 pgridEventEnabled = False
                 projekti.PridobiProjekte()

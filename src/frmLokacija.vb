@@ -91,6 +91,7 @@ Public Class frmLokacija
             Catch ex As Exception
                 MsgBox(ex.Message)
                 Me.Close()
+                Return
             End Try
 
         End If

@@ -31,6 +31,7 @@ Public Class AnalizaKonstrukcijeTest
         Dim rt As Double = 0.13 + 0.015 / 0.8 + 0.25 / 0.76 + 0.15 / 0.036 + 0.04
         Assert.Equal(True, Baza.Vrednost("SELECT Difuzija FROM Konstrukcija WHERE idKonstrukcija = " & v.k.Id))
         Assert.Equal(Format(1 / rt, "#0.000"), a.txtU.LabelText)
+        Assert.Equal(Format(Math.Sqrt(0.8 * 1600 * 1000) / 1000, "#0.00"), a.txtTopVpojnost.LabelText) ' √(λρc) of the plaster inside
         Assert.Equal("0", a.txtMaxKondenzat.LabelText)
         Assert.Equal("No condensation", a.txtKondenzacijaKonstrukcija.LabelText)
 

@@ -172,6 +172,11 @@ Public Class ConeTest
         Pomoc.Klikni(v, "btnPotrdi_Click")
         Assert.Contains("Name is mandatory field", Pomoc.Sporocila.Single())
         v.txtNaziv.MyText = "Hall"
+        ' The air exchange dialog converts with the net volume, so with that box empty it does not open.
+        v.txtNetoProstor.MyText = ""
+        Assert.Throws(Of InvalidOperationException)(Sub() Izracunaj(Of CalcPrezrac)("pickIzmenjava_Click", Sub(c) c.txtDan.MyText = "1"))
+        Assert.Contains("Net heated volume is mandatory field", Pomoc.Sporocila(1))
+        v.txtNetoProstor.MyText = "2000"
         ' Natural: refused when the rate is over 0.7 /h and the flow over 1200 m³/h (1 /h · 2000 m³).
         Izracunaj(Of CalcPrezrac)("pickIzmenjava_Click", Sub(c) c.txtDan.MyText = "1")
         Pomoc.Klikni(v, "btnPotrdi_Click")
@@ -179,8 +184,8 @@ Public Class ConeTest
         Pomoc.Klikni(v, "pickPrezracevanje_Click") : Pomoc.Izberi("2", 0)
         Izracunaj(Of CalcPrezrac)("pickIzmenjava_Click", Sub(c) c.txtDan.MyText = "900")
         Pomoc.Klikni(v, "btnPotrdi_Click")
-        Assert.Equal(3, Pomoc.Sporocila.Count)
-        Assert.All(Pomoc.Sporocila.Skip(1), Sub(s) Assert.Contains("Plese choose Mechanical with heat recovery", s))
+        Assert.Equal(4, Pomoc.Sporocila.Count)
+        Assert.All(Pomoc.Sporocila.Skip(2), Sub(s) Assert.Contains("Plese choose Mechanical with heat recovery", s))
         Assert.Equal(0L, Baza.Vrednost("SELECT COUNT(*) FROM Cona WHERE Naziv = 'Hall'"))
 
         Pomoc.Klikni(v, "btnPreklici_Click")

@@ -56,6 +56,12 @@ Public Class ProjektiTest
         Assert.Equal("House A", Pomoc.Polje(v, "txtNaziv").MyText)
         Pomoc.Klikni(v, "btnUredi_Click")
         Pomoc.Polje(v, "txtNaziv").MyText = "House A2"
+        ' A location stored without its radiation table leaves the project none, not Maribor's.
+        UporabniskaLokacija(1001, "Graz")
+        Baza.Vrednost("UPDATE Koordinate SET ConaSoncnoSevanje = NULL WHERE KoordinateId = 1001")
+        Pomoc.Klikni(v, "pickLokacija_Click")
+        Pomoc.Izberi("Graz", 1)
+        Assert.Null(CType(Pomoc.Polje(v, "m"), Projekt).PridobiSoncnoSevanje(0, "NI"))
         Pomoc.Klikni(v, "pickLokacija_Click")
         Pomoc.Izberi("Koper", 1)
         Assert.Equal("2000 Kday/a", Pomoc.Polje(v, "txtTempPrim").MyText)
@@ -68,10 +74,9 @@ Public Class ProjektiTest
         Assert.Equal("Slovenia/Koper", Pomoc.Polje(v, "txtLokacija").MyText)
     End Sub
 
-    ' The location dialog's own fields, the latitude through its picker, the monthly values in its grid.
+    ' The location dialog's own fields, the latitude through its picker (none when Nothing), the monthly values in its grid.
     Private Shared Sub VnesiLokacijo(ByVal f As Form, ByVal sirina As String, ByVal mesecno As Func(Of Integer, Double()))
-        Pomoc.Klikni(f, "pickLatitude_Click")
-        Pomoc.Izberi(sirina, 0)
+        If sirina IsNot Nothing Then Pomoc.Klikni(f, "pickLatitude_Click") : Pomoc.Izberi(sirina, 0)
         Dim g As C1FlexGrid = Pomoc.Polje(f, "gridMesec")
         For m As Integer = 1 To 12
             For s As Integer = 1 To 3
@@ -81,19 +86,23 @@ Public Class ProjektiTest
         Pomoc.Klikni(f, "btnOK_Click")
     End Sub
 
+    Private Shared Sub NovaLokacija(ByVal v As cProjekt, ByVal kraj As String, ByVal sirina As String, ByVal mesecno As Func(Of Integer, Double()))
+        Pomoc.Klikni(v, "pickLokacija_Click")
+        Pomoc.VDialogu(Of frmLokacija)(Sub() Pomoc.Izberi("<New Location>", 1), Sub(f)
+            Pomoc.Klikni(f, "pickDrzava_Click") : Pomoc.Izberi("Austria", 0)
+            Pomoc.Polje(f, "txtKraj").MyText = kraj
+            Pomoc.Polje(f, "txtTempPrim").MyText = "3400"
+            Pomoc.Polje(f, "txtTempProjekt").MyText = "-14"
+            VnesiLokacijo(f, sirina, mesecno)
+        End Sub)
+    End Sub
+
     <Fact>
     Public Sub ANewLocationIsAddedChosenAndEdited()
         Dim v As cProjekt = Pogled(Pomoc.OdpriOsnovni())
         Pomoc.Klikni(v, "mnuNov_Click")
         Pomoc.Polje(v, "txtNaziv").MyText = "House G"
-        Pomoc.Klikni(v, "pickLokacija_Click")
-        Pomoc.VDialogu(Of frmLokacija)(Sub() Pomoc.Izberi("<New Location>", 1), Sub(f)
-            Pomoc.Klikni(f, "pickDrzava_Click") : Pomoc.Izberi("Austria", 0)
-            Pomoc.Polje(f, "txtKraj").MyText = "Graz"
-            Pomoc.Polje(f, "txtTempPrim").MyText = "3400"
-            Pomoc.Polje(f, "txtTempProjekt").MyText = "-14"
-            VnesiLokacijo(f, "45", Function(m) {m - 1, 80, 1000 * m})
-        End Sub)
+        NovaLokacija(v, "Graz", "45", Function(m) {m - 1, 80, 1000 * m})
         Assert.Equal("Austria/Graz", Pomoc.Polje(v, "txtLokacija").MyText)
         Pomoc.Klikni(v, "btnPotrdi_Click")
 
@@ -110,6 +119,18 @@ Public Class ProjektiTest
         Assert.Equal(1000 * 1.74, CDbl(New Lokacija(1001).PridobiSoncnoSevanje(90, "S")("Jan")), 6)
         Assert.Equal("365 kWh/m²", Pomoc.Polje(v, "txtEnergijaSevanja").MyText)
         Assert.Empty(Pomoc.Sporocila)
+
+        ' A location that cannot be read: its dialog closes after the message.
+        Baza.Vrednost("UPDATE Koordinate SET ConaSoncnoSevanje = 'x' WHERE KoordinateId = 1001")
+        Pomoc.Klikni(v, "btnEditLocation_Click")
+        Assert.Contains("Get location data", Pomoc.Sporocila.Single())
+        Assert.Empty(Application.OpenForms.OfType(Of frmLokacija)())
+        Assert.False(v.IsDisposed) ' the program keeps running
+
+        ' Without a latitude the stored factors of latitude 0 make every tilted row the horizontal one.
+        NovaLokacija(v, "Linz", Nothing, Function(m) {m, 80, 1000})
+        Assert.Equal("Austria/Linz", Pomoc.Polje(v, "txtLokacija").MyText)
+        Assert.Equal(1000.0, CDbl(New Lokacija(1002).PridobiSoncnoSevanje(90, "S")("Jan")), 6)
     End Sub
 
     Private Shared Function Izvozi(ByVal v As cProjekt) As String
@@ -171,6 +192,17 @@ Public Class ProjektiTest
         Assert.Equal(1, Stevilo("SELECT COUNT(*) FROM Projekt WHERE Stavba LIKE 'House Y -Import%' AND unid <> '" & unid & "'"))
         Assert.Equal(2, Pomoc.Sporocila.Count)
         Assert.All(Pomoc.Sporocila, Sub(s) Assert.Contains("Project already exists. Overwrite?", s))
+
+        ' An overwrite whose import fails on a broken file keeps the stored project.
+        Dim id As Double = Stevilo("SELECT idProjekt FROM Projekt WHERE unid = '" & unid & "'")
+        Dim ds As New DataSet()
+        ds.ReadXml(datoteka)
+        ds.Tables.Add("Cona").Columns.Add("Naziv").Table.Rows.Add("Zone")
+        ds.WriteXml(datoteka, XmlWriteMode.WriteSchema)
+        Pomoc.Odgovor = DialogResult.Yes
+        Pomoc.Datoteka(Sub() Pomoc.Klikni(v, "mnuUvozi_Click"), datoteka)
+        Assert.Contains("Error on import file", Pomoc.Sporocila.Last())
+        Assert.Equal(1, Stevilo("SELECT COUNT(*) FROM Projekt WHERE idProjekt = " & id))
     End Sub
 
     ' A user location: library location 4 (Wien) under another id, name and unid.
